@@ -1,0 +1,76 @@
+#Region "Imports"
+
+Imports ScLibrary.ScFunctions
+Imports ScNetException
+Imports ScNetCalendar
+Imports ScNetDayInsert
+Imports ScNetResource
+Imports ScNetModelLib
+#End Region
+
+Partial Public Class ScProOCX
+    Inherits System.Windows.Forms.ContainerControl
+
+#Region "DLL INSERT"
+
+
+#End Region
+    Private Sub pic_main_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pic_main.Paint
+    End Sub
+
+    Private Sub pic_Hscroll_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pic_Hscroll.Paint
+
+    End Sub
+
+    Private Sub pic_sfondoRis_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles pic_sfondoRis.Paint
+    End Sub
+
+    ''' <summary>
+    ''' Shows or hides the task tooltip when Z is pressed. No return value is assigned, so the
+    ''' function always returns False and the key is never marked as handled.
+    ''' </summary>
+    Protected Overrides Function ProcessCmdKey(ByRef msg As System.Windows.Forms.Message, ByVal keyData As System.Windows.Forms.Keys) As Boolean
+
+        'IMPLEMENTAZIONE TOOLTIP GANTT
+
+        Dim KeyKey As Long
+
+        ' keyData carries modifier flags in its high bits, so Ctrl+Z is 131162 rather than 90.
+        ' Only a plain Z with no modifiers will match the test below.
+        KeyKey = keyData
+
+        ' The shortcut works only when the Gantt tooltip setting is exactly 1. Any other value
+        ' ignores the key.
+        If gint_GanttToolTip = 1 Then
+            ' 90 is the value of Keys.Z.
+            If KeyKey = 90 Then
+                ' Zero means no task is current, so there is nothing to describe.
+                If gint_curindex <> 0 Then
+                    ' Rebuilds the tooltip for the current task on every press. Holding the key
+                    ' repeats the call.
+                    newtooltip(gint_curindex)
+                Else
+                    ' Pressing Z with no current task hides a tooltip left over from an earlier
+                    ' task.
+                    txt_tooltip.Visible = False
+                End If
+
+            End If
+
+
+        End If
+
+
+        'FINE BLOCCO
+    End Function
+
+#Region "EVENT HANDLER"
+
+#End Region
+
+#Region "Event Click Ctrl"
+
+#End Region
+
+
+End Class

@@ -28,7 +28,7 @@ Partial Public Class ScProOCX
         Dim MytbBeg As Single, MyTbDur As Single
         ' Locked blocks, blocks in a multi group (TBgroup < 0) and blocks pinned to a resource
         ' keep their resource. These early exits return 0, the same value as an error.
-        If MatBlocks(myblock).TbLocked <> System.DateTime.FromOADate(0) Then Exit Function
+        If MatBlocks(myblock).TbLocked <> #1/1/2000# Then Exit Function
         If MatBlocks(myblock).TBgroup < 0 Then Exit Function
         If MatBlocks(myblock).TBResLock > 0 Then Exit Function
         tbTemp = MatBlocks(myblock).IDres
@@ -115,7 +115,7 @@ errHandler:
         Dim tbFirstVis As Short
         Dim tbRef As Date
         ' An unset reference date falls back to the chart start.
-        If gdat_GanttRef = System.DateTime.FromOADate(0) Then
+        If gdat_GanttRef = #1/1/2000# Then
             tbRef = gdat_GanttIni
         Else
             tbRef = gdat_GanttRef
@@ -438,7 +438,7 @@ errHandler:
             MatPesi(3, i) = MatBlocks(i).Desc
             MatPesi(4, i) = MatBlocks(i).TBsetup
             MatPesi(5, i) = 0
-            If MatBlocks(i).TbLocked = System.DateTime.FromOADate(0) Then
+            If MatBlocks(i).TbLocked = #1/1/2000# Then
                 MatPesi(6, i) = 0
             Else
                 MatPesi(6, i) = 1
@@ -552,7 +552,7 @@ errHandler:
         Dim x As Single, y As Single, x1 As Single, y1 As Single, x2 As Single, y2 As Single, mybrush As New System.Drawing.SolidBrush(Color.Black)
         Dim mypen As New System.Drawing.Pen(System.Drawing.Color.Black)
         Dim tbRef As Date
-        If gdat_GanttRef = System.DateTime.FromOADate(0) Then
+        If gdat_GanttRef = #1/1/2000# Then
             tbRef = gdat_GanttIni
         Else
             tbRef = gdat_GanttRef

@@ -63,7 +63,7 @@ Partial Public Class ScProOCX
         ' Offset from the start of the month in pixels. With 30 days and zoom*mp = 60, dayWidth is
         ' 720; on day 16 at 00:00 the offset is 360, so the first month boundary is drawn at x =
         ' 360.
-        myleft = ((Day(mydate) - 1) * 60 * 24 + Hour(mydate) * 60 + Minute(mydate)) / (gsng_zoom * gsng_mp)
+        myleft = ((DateAndTime.Day(mydate) - 1) * 60 * 24 + Hour(mydate) * 60 + Minute(mydate)) / (gsng_zoom * gsng_mp)
         myindex = Int(myleft / mydayWidth)
 
         myleft = mydayWidth - (myleft - myindex * mydayWidth)
@@ -438,7 +438,7 @@ Partial Public Class ScProOCX
             myini = MatBlocks(myTB).TBbeg
         End If
         If finegantt = #1/1/2000# Then
-            finegantt = CDate("01/01/2020")
+            finegantt = DateAdd(DateInterval.Day, glng_GanttWin, gdat_GanttIni)
         End If
 
         For myi = 1 To nb1

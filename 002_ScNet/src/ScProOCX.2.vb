@@ -72,10 +72,7 @@ Partial Public Class ScProOCX
 			arrCor(6).y = 0
 			
 			' Fill mode 2 is WINDING.
-			region1 = CreatePolygonRgn(arrCor(1), dx, 2)
-			' The window takes ownership of the region, so region1 is not deleted here; True
-			' repaints at once.
-			Call SetWindowRgn(picvirtualeS.Handle.ToInt32, region1, True)
+			picvirtualeS.Region = PolygonRegion(arrCor, dx)
 			
 			' Bar colours are stored as OLE colour values.
 			picvirtualeS.BackColor = ColorTranslator.FromOle(MatBarre(IDbar).BackColor)
@@ -110,8 +107,7 @@ Partial Public Class ScProOCX
 			arrCor(6).x = 0
 			arrCor(6).y = yraggio / 2
 			
-			region1 = CreatePolygonRgn(arrCor(1), dx, 2)
-			Call SetWindowRgn(picvirtualeS.Handle.ToInt32, region1, True)
+			picvirtualeS.Region = PolygonRegion(arrCor, dx)
 			
 			picvirtualeS.BackColor = ColorTranslator.FromOle(MatBarre(IDbar).BackColor)
 			picvirtualeS.ForeColor = ColorTranslator.FromOle(MatBarre(IDbar).ForeColor)
@@ -140,8 +136,7 @@ Partial Public Class ScProOCX
 			arrCor(4).x = 0
 			arrCor(4).y = 0
 			
-			region1 = CreatePolygonRgn(arrCor(1), dx, 2)
-			Call SetWindowRgn(picvirtualeS.Handle.ToInt32, region1, True)
+			picvirtualeS.Region = PolygonRegion(arrCor, dx)
 			
 			picvirtualeS.BackColor = ColorTranslator.FromOle(MatBarre(IDbar).BackColor)
 			picvirtualeS.ForeColor = ColorTranslator.FromOle(MatBarre(IDbar).ForeColor)
@@ -167,8 +162,7 @@ Partial Public Class ScProOCX
 			arrCor(4).x = 0
 			arrCor(4).y = yraggio
 			
-			region1 = CreatePolygonRgn(arrCor(1), dx, 2)
-			Call SetWindowRgn(picvirtualeS.Handle.ToInt32, region1, True)
+			picvirtualeS.Region = PolygonRegion(arrCor, dx)
 			
 			picvirtualeS.BackColor = ColorTranslator.FromOle(MatBarre(IDbar).BackColor)
 			picvirtualeS.ForeColor = ColorTranslator.FromOle(MatBarre(IDbar).ForeColor)
@@ -179,6 +173,19 @@ Partial Public Class ScProOCX
 		picstart(Index).Image = picvirtualeS.Image
 		
 	End Sub
+	
+	''' <summary>
+	''' The region of the polygon through points 1 to n, filled by the winding rule (fill mode 2).
+	''' </summary>
+	Private Function PolygonRegion(ByRef arrCor() As POINTAPI, ByVal n As Short) As Region
+		Dim points(n - 1) As Point
+		For i As Short = 1 To n
+			points(i - 1) = New Point(arrCor(i).x, arrCor(i).y)
+		Next
+		Dim path As New Drawing2D.GraphicsPath(Drawing2D.FillMode.Winding)
+		path.AddPolygon(points)
+		Return New Region(path)
+	End Function
 	
 	''' <summary>
 	''' Same shapes as FormeIniNew, but the region is clipped directly onto picstart(Index) itself.
@@ -235,8 +242,7 @@ Partial Public Class ScProOCX
 				arrCor(6).x = 0
 				arrCor(6).y = 0
 				
-				region1 = CreatePolygonRgn(arrCor(1), dx, 2)
-				Call SetWindowRgn(.Handle.ToInt32, region1, True)
+				.Region = PolygonRegion(arrCor, dx)
 				
 				.BackColor = ColorTranslator.FromOle(MatBarre(IDbar).BackColor)
 				.ForeColor = ColorTranslator.FromOle(MatBarre(IDbar).ForeColor)
@@ -270,8 +276,7 @@ Partial Public Class ScProOCX
 				arrCor(6).x = 0
 				arrCor(6).y = yraggio / 2
 				
-				region1 = CreatePolygonRgn(arrCor(1), dx, 2)
-				Call SetWindowRgn(.Handle.ToInt32, region1, True)
+				.Region = PolygonRegion(arrCor, dx)
 				
 				.BackColor = ColorTranslator.FromOle(MatBarre(IDbar).BackColor)
 				.ForeColor = ColorTranslator.FromOle(MatBarre(IDbar).ForeColor)
@@ -300,8 +305,7 @@ Partial Public Class ScProOCX
 				arrCor(4).x = 0
 				arrCor(4).y = 0
 				
-				region1 = CreatePolygonRgn(arrCor(1), dx, 2)
-				Call SetWindowRgn(.Handle.ToInt32, region1, True)
+				.Region = PolygonRegion(arrCor, dx)
 				
 				.BackColor = ColorTranslator.FromOle(MatBarre(IDbar).BackColor)
 				.ForeColor = ColorTranslator.FromOle(MatBarre(IDbar).ForeColor)
@@ -327,8 +331,7 @@ Partial Public Class ScProOCX
 				arrCor(4).x = 0
 				arrCor(4).y = yraggio
 				
-				region1 = CreatePolygonRgn(arrCor(1), dx, 2)
-				Call SetWindowRgn(.Handle.ToInt32, region1, True)
+				.Region = PolygonRegion(arrCor, dx)
 				
 				.BackColor = ColorTranslator.FromOle(MatBarre(IDbar).BackColor)
 				.ForeColor = ColorTranslator.FromOle(MatBarre(IDbar).ForeColor)

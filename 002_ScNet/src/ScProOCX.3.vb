@@ -171,11 +171,11 @@ Partial Public Class ScProOCX
 		AP1 = ResAdd(3, "id3", "Press 2", "STA")
 		AP1 = ResAdd(4, "id4", "Binding", "ALL")
 		' Only resource 1 gets a secondary duration; the others get a primary duration of 0.
-		Call set_ResPrimaryDur(1, 1)
-		Call set_ResSecondaryDur(1, 0.5)
-		Call set_ResPrimaryDur(2, 0)
-		Call set_ResPrimaryDur(3, 0)
-		Call set_ResPrimaryDur(4, 0)
+		ResPrimaryDur(1) = 1
+		ResSecondaryDur(1) = 0.5
+		ResPrimaryDur(2) = 0
+		ResPrimaryDur(3) = 0
+		ResPrimaryDur(4) = 0
 		AP1 = BarAdd(1, "id1", "Prima Barra", RGB(0, 0, 0), RGB(255, 0, 0), 0, 70, 10, "Arial", 8, 0, 0)
 		AP1 = BarAdd(2, "id2", "Seconda Barra", RGB(0, 0, 255), RGB(255, 255, 0), 18, 70, 30, "Times New Roman", 8, 0, 1)
 		AP1 = NwAdd(1, DateAdd(DateInterval.Minute, 2000, appo), 4, 0, "Sciopero")

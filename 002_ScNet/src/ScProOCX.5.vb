@@ -193,8 +193,8 @@ Partial Public Class ScProOCX
         'check if new and previous resource have different factors
         res1 = ResIndex(rres)
         res2 = idx_newres
-        teff_oldres = get_ResEff(res1)
-        teff_newres = get_ResEff(res2)
+        teff_oldres = ResEff(res1)
+        teff_newres = ResEff(res2)
 
 
         ' Duration is scaled by efficiency, old/new: 10 h at 80% moved to a 100% resource becomes
@@ -385,8 +385,8 @@ after_adjust:
         'check if new and previous resource have different factors
         res1 = ResIndex(rres)
         res2 = idx_newres
-        teff_oldres = get_ResEff(res1)
-        teff_newres = get_ResEff(res2)
+        teff_oldres = ResEff(res1)
+        teff_newres = ResEff(res2)
 
 
         MatBlocks(idx_tbdop).TBdur = olddur * (teff_oldres / 100) * (100 / teff_newres)
@@ -431,7 +431,7 @@ after_adjust:
 
                 ' Collects every block on the target resource that ends after the new start, i.e.
                 ' overlaps or follows it.
-                If get_TbRealEnd(i) > MatBlocks(idx_tbdop).TBbeg Then
+                If TbRealEnd(i) > MatBlocks(idx_tbdop).TBbeg Then
 
                     totrow = UBound(matsup, 2)
                     ReDim Preserve matsup(2, totrow + 1)
@@ -507,14 +507,14 @@ tbnext:
             totrow = UBound(matsup, 2)
             ' myfine chains ends: each pushed block is allocated at the previous one's real end.
             ' If the dropped block ends at 12:00, the next starts at 12:00, and so on.
-            myfine = get_TbRealEnd(idx_tbdop)
+            myfine = TbRealEnd(idx_tbdop)
 
             For i = 1 To totrow
 
                 ' Blocks already starting at or after myfine are left where they are.
                 If MatBlocks(CShort(matsup(1, i))).TBbeg < myfine Then
                     tbidx = TbAllocate(CShort(matsup(1, i)), myfine)
-                    myfine = get_TbRealEnd(tbidx)
+                    myfine = TbRealEnd(tbidx)
                 End If
 
             Next i
@@ -811,8 +811,8 @@ after_adjust2:
         'check if new and previous resource have different factors
         idx_tbreker = ResIndex(idx_vecchia_res_user1)
 
-        teff_oldres = get_ResEff(idx_tbreker)
-        teff_newres = get_ResEff(idx_newres_user1)
+        teff_oldres = ResEff(idx_tbreker)
+        teff_newres = ResEff(idx_newres_user1)
 
         newdur = MatBlocks(Index).TBdur
         newavv = MatBlocks(Index).TBavv

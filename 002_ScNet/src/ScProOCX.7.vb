@@ -528,8 +528,8 @@ Partial Public Class ScProOCX
         Dim lint_TBS As Short, lint_TBT As Short
         Dim MaxLnk As Short
         Dim myLnk As Short
-        lint_TBS = Me.Item(TBindexSource)
-        lint_TBT = Me.Item(TBindexTarget)
+        lint_TBS = Me(TBindexSource)
+        lint_TBT = Me(TBindexTarget)
 
         ' 0 from Item on either side stores no link.
         If lint_TBS = 0 Or lint_TBT = 0 Then

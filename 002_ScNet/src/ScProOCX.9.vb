@@ -24,9 +24,9 @@ Partial Public Class ScProOCX
 
         'codice
         'determino la data da cui iniziano gli Zoom
-        If gdat_GanttRef <> Date.FromOADate(0) Then
+        If gdat_GanttRef <> #1/1/2000# Then
             ' Positions are measured from gdat_GanttRef whenever it differs from
-            ' Date.FromOADate(0), otherwise from gdat_GanttIni. The paint routines pick their
+            ' #1/1/2000#, otherwise from gdat_GanttIni. The paint routines pick their
             ' origin the same way, so headers and bars stay aligned.
             TMP_GanttIni = gdat_GanttRef
         Else
@@ -370,7 +370,7 @@ Partial Public Class ScProOCX
         Dim myfont As System.Drawing.Font
         Dim mymeasure As SizeF
         'inizializzazione tmp_gantt
-        If gdat_GanttRef <> Date.FromOADate(0) Then
+        If gdat_GanttRef <> #1/1/2000# Then
             TMP_GanttIni = gdat_GanttRef
         Else
             TMP_GanttIni = Me.gdat_GanttIni
@@ -494,7 +494,7 @@ Partial Public Class ScProOCX
         Dim myfont As System.Drawing.Font
         Dim mymeasure As SizeF
         'inizializzazione tmp_gantt
-        If gdat_GanttRef <> Date.FromOADate(0) Then
+        If gdat_GanttRef <> #1/1/2000# Then
             TMP_GanttIni = gdat_GanttRef
         Else
             TMP_GanttIni = Me.gdat_GanttIni
@@ -502,7 +502,7 @@ Partial Public Class ScProOCX
 
         myfont = New Drawing.Font(Me.Font, System.Drawing.FontStyle.Regular)
         myBrush = New System.Drawing.SolidBrush(pic_calendarioP.ForeColor)
-        mydate = CDate("13/01/2005")
+        mydate = DateSerial(2005, 1, 13)
         'verifica l'europeo
         mystr = CStr(mydate)
         ' 13 cannot be a month, so a short date beginning with 13 means the day comes first. The

@@ -6,7 +6,7 @@ Friend Class frm_register
 	Private Sub cmd_ok_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmd_ok.Click
 		' Only the first 10 characters go to gstr_sdk; the full code, up to 20, is saved.
 		gstr_sdk = Microsoft.VisualBasic.Left(txt_psw.Text, 10)
-		SaveSetting("ScPro", "Settings", "Run", txt_psw.Text)
+		SaveSetting("ScNet", "Settings", "Run", txt_psw.Text)
 		controlla2()
 		Me.Close()
 	End Sub

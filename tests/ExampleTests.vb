@@ -16,7 +16,7 @@ Public Class ExampleTests
                        Ui.Settle()
                        Dim c As ScProOCX = Chart(f)
                        Assert.Equal(2, Ui.Messages.Count)
-                       Assert.StartsWith("Design license not available", Ui.Messages(0))
+                       Assert.StartsWith("Design license not available", Ui.Messages(0), StringComparison.Ordinal)
                        Assert.Equal(f.Width - 10, c.Width)
                        Assert.Equal(f.Height - 36, c.Height)
                        For Each name As String In {"pic_calendarioP", "pic_risorse", "cmd_open", "cmd_zoomin", "pic_Hscroll", "pic_Vscroll"}

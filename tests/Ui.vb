@@ -1,5 +1,7 @@
 Imports System.Threading
 
+<Assembly: Xunit.CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Runs test code on one UI thread with a message loop. A timer on that thread closes each message
 ''' box, keeping its text in Messages, and hands every other modal dialog to DialogHandler.

@@ -140,7 +140,7 @@ Partial Class ScProOCX
         'before the block "after" (if any)
 
         New_Beg = MatBlocks(Index).TBbeg
-        If New_TbBeg = #1/1/2000# Then
+        If New_TbBeg <> #1/1/2000# Then
             New_Beg = New_TbBeg
         End If
         ' TBdis, and the locked point below, bound the start only when the mode is above 0.

@@ -72,6 +72,7 @@ Partial Public Class ScProOCX : Inherits System.Windows.Forms.ContainerControl
                     .TBnw = 0
                     .TBgroup = TBgroup
                     .TBuser = TBuser
+                    .TBsetup = ""
                     .TBbook = CDate(Now)
                     .TbLocked = #1/1/2000#
                     .TBavv = 0
@@ -573,9 +574,9 @@ fakeexit:
         For int_riga = 1 To ResMax
             If gsng_GanttY >= VB6.PixelsToTwipsY(lbl_risorse(int_riga).Top) And gsng_GanttY < VB6.PixelsToTwipsY(lbl_risorse(int_riga).Top) + VB6.PixelsToTwipsY(lbl_risorse(int_riga).Height) Then gint_ganttresindex = int_riga
         Next int_riga
-        ' The click X is converted back to minutes after the origin: X 60 with zoom*mp = 2 gives
-        ' 120 minutes.
-        OraAllora = DateAdd(DateInterval.Minute, gsng_GanttX * (gsng_zoom * gsng_mp), Oraora)
+        ' The click X, in twips, is converted back to minutes after the origin: 60 pixels with
+        ' zoom*mp = 2 give 120 minutes.
+        OraAllora = DateAdd(DateInterval.Minute, gsng_GanttX * (gsng_zoom * gsng_mp / VB6.PixelsToTwipsX(1)), Oraora)
 
         txt_tooltip.Visible = False
         RaiseEvent GanttClick(Me, New GanttClickEventArgs(OraAllora, gint_button))

@@ -330,8 +330,10 @@ Partial Public Class ScProOCX
                     End Select
                     strRec = "TB " & strTbID & " KEY " & strTbKey & " RES " & strTbRes & " USER " & strTbUser
                     ' Fields are passed out of file order: the seventh and eighth as dates, then
-                    ' the sixth as Single, then the eleventh and the fifth as Short.
-                    intIdx = TbAdd(CShort(strTbID), strTbKey, strTb3, CShort(strTbRes), CDate(strTb7), CDate(strTb8), CSng(strTb6), CShort(strTb11), CShort(strTb5), strTbUser)
+                    ' the sixth as Single, then the eleventh and the fifth as Short. The sixth is the
+                    ' duration already scaled by the resource efficiency, which TbAdd applies again,
+                    ' so it is passed unscaled.
+                    intIdx = TbAdd(CShort(strTbID), strTbKey, strTb3, CShort(strTbRes), CDate(strTb7), CDate(strTb8), CSng(strTb6) * ResEff(ResIndex(CShort(strTbRes))) / 100, CShort(strTb11), CShort(strTb5), strTbUser)
                     TbAva(intIdx) = CDate(strTbAva)
                     ' From 1.2 on, records carry booking date, setup, urgency, level and lock
                     ' date.
@@ -375,6 +377,7 @@ Partial Public Class ScProOCX
                     GoTo ExitOpen
             End Select
         Loop
+        GanttTimeLine = CShort(strTimeLine)
         GanttOpen = 1
 
 ExitOpen:

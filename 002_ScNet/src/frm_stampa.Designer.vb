@@ -4,6 +4,8 @@
 		MyBase.New()
 		'This call is required by the Windows Form Designer.
 		InitializeComponent()
+		'Under Mono the picture box takes its picture's size at once only when its window exists.
+		Dim pictureWindow As IntPtr = Me.pic_stampa.Handle
 	End Sub
 	'Form overrides dispose to clean up the component list.
 	<System.Diagnostics.DebuggerNonUserCode()> Protected Overloads Overrides Sub Dispose(ByVal Disposing As Boolean)

@@ -236,6 +236,49 @@ Public Class ExampleTests
     End Sub
 
     <Fact>
+    Public Sub A11_AboutAndRegistrationWithAWrongCode()
+        Dim before As String = GetSetting("ScNet", "Settings", "Run", vbNullChar)
+        Try
+            WithExample(False, Sub(f, c)
+                                   Dim seen As New List(Of String)
+                                   Dim registered As Boolean = False
+                                   Ui.DialogHandler = Sub(dialog)
+                                                          Dim about As ScNet.frmAbout = TryCast(dialog, ScNet.frmAbout)
+                                                          Dim register As ScNet.frm_register = TryCast(dialog, ScNet.frm_register)
+                                                          If about IsNot Nothing AndAlso Not registered AndAlso seen.Count = 0 Then
+                                                              seen.AddRange({about.lblTitle.Text, about.lblVersion.Text, about.lblDescription.Text})
+                                                              about.BeginInvoke(New MethodInvoker(AddressOf about.cmd_register.PerformClick))
+                                                          ElseIf register IsNot Nothing AndAlso Not registered Then
+                                                              registered = True
+                                                              seen.Add(register.txt_psw.Text)
+                                                              register.txt_psw.Text = "WRONGCODE"
+                                                              register.BeginInvoke(New MethodInvoker(AddressOf register.cmd_ok.PerformClick))
+                                                          ElseIf about IsNot Nothing AndAlso registered Then
+                                                              about.Close()
+                                                          End If
+                                                      End Sub
+                                   Press(c, "cmd_info")
+                                   Assert.True(registered)
+                                   Assert.Equal("ScNet 1.0", seen(0))
+                                   Assert.StartsWith("Serial number: ", seen(1), StringComparison.Ordinal)
+                                   Assert.Equal("The present is a ShareWare ActiveX designed to build professional scheduling applications", seen(2))
+                                   Assert.Equal(If(before = vbNullChar, "demo", before), seen(3))
+                                   Assert.Equal("WRONGCODE", GetSetting("ScNet", "Settings", "Run"))
+                                   Using again As New ScNet.frm_register
+                                       again.Show()
+                                       Assert.Equal("WRONGCODE", again.txt_psw.Text)
+                                   End Using
+                                   Ui.Messages.Clear()
+                                   Using other As New ScProOCX
+                                       Assert.StartsWith("Design license not available", Ui.Messages(0), StringComparison.Ordinal)
+                                   End Using
+                               End Sub)
+        Finally
+            If before = vbNullChar Then DeleteSetting("ScNet", "Settings", "Run") Else SaveSetting("ScNet", "Settings", "Run", before)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub A12_PrintIsNotInTheDemoAndSaveIsForTheHost()
         WithExample(True, Sub(f, c)
                               Dim saves As Integer = 0

@@ -147,8 +147,8 @@ errHandler:
             picstart(max).BringToFront()
         End If
         myStep = "Calc"
-        ' Minutes from the reference date divided by zoom * mp give twips. For example, 120
-        ' minutes at zoom * mp = 0.1 is 1200 twips.
+        ' Minutes from the reference date divided by zoom * mp give pixels. For example, 120
+        ' minutes at zoom * mp = 0.1 is 1200 pixels.
         Y2 = (DateDiff(Microsoft.VisualBasic.DateInterval.Minute, tbRef, MatBlocks(max).TBbeg) / (gsng_zoom * gsng_mp))
         ' The duration is truncated to whole minutes, and a negative duration draws as zero width.
         mydurtime = Int(MatBlocks(max).TBdur * 60) / (gsng_zoom * gsng_mp)
@@ -160,9 +160,9 @@ errHandler:
         altezzariga = VB6.PixelsToTwipsY(lbl_risorse(myresk).Height)
         mybar = BarIndex(MatBlocks(max).IDbar)
         myStep = "WriteP"
-        pic_blocco(max).Left = VB6.TwipsToPixelsX(Y2)
+        pic_blocco(max).Left = Y2
         pic_blocco(max).Top = VB6.TwipsToPixelsY(mydifftime)
-        pic_blocco(max).Width = VB6.TwipsToPixelsX(mydurtime)
+        pic_blocco(max).Width = mydurtime
         ' A resource ResMode of 0 or more overrides the chart-wide mode.
         If MatRisorse(myresk).ResMode > -1 Then
             myGroup = MatRisorse(myresk).ResMode

@@ -797,15 +797,15 @@ after_adjust2:
 
         idx_newres_user1 = ResIndex(New_TbRes)
         pic_blocco(Index).Top = lbl_risorse.Item(idx_newres_user1).Top
-        ' Minutes over zoom*mp give twips: 600 min with zoom*mp 2 is 300 twips.
-        pic_blocco(Index).Left = VB6.TwipsToPixelsX(DateDiff(DateInterval.Minute, olddatbase, New_TbBeg) / (gsng_zoom * gsng_mp))
+        ' Minutes over zoom*mp give pixels: 600 min with zoom*mp 2 is 300 pixels.
+        pic_blocco(Index).Left = DateDiff(DateInterval.Minute, olddatbase, New_TbBeg) / (gsng_zoom * gsng_mp)
 
 
         pic_blocco.Item(Index).BringToFront()
 
         MatBlocks(Index).IDres = MatRisorse(idx_newres_user1).ID
         ' The start is recomputed from the pixel-rounded Left, so it snaps to whole pixels.
-        MatBlocks(Index).TBbeg = DateAdd(DateInterval.Minute, VB6.PixelsToTwipsX(pic_blocco(Index).Left) * (gsng_zoom * gsng_mp), olddatbase)
+        MatBlocks(Index).TBbeg = DateAdd(DateInterval.Minute, pic_blocco(Index).Left * (gsng_zoom * gsng_mp), olddatbase)
 
         'adjust duration
         'check if new and previous resource have different factors
@@ -860,7 +860,7 @@ after_adjust2:
 
             MatBlocks(Index).TBavv = newavv * (teff_oldres / 100) * (100 / teff_newres)
 
-            pic_blocco(Index).Width = VB6.TwipsToPixelsX(Int((MatBlocks(Index).TBdur + MatBlocks(Index).TBavv) * 60) / (gsng_zoom * gsng_mp))
+            pic_blocco(Index).Width = Int((MatBlocks(Index).TBdur + MatBlocks(Index).TBavv) * 60) / (gsng_zoom * gsng_mp)
 
             retvalue = Index
 

@@ -284,9 +284,9 @@ Partial Public Class ScProOCX
             MatBlocks(Index).TBdur = Value
             ' The bar width follows the new duration plus the current TBnw. Int drops partial
             ' minutes before scaling. For example, 2.5 hours is 150 minutes; divided by a
-            ' gsng_zoom*gsng_mp of 0.5 that gives 300 twips, which is 20 pixels at 96 DPI.
+            ' gsng_zoom*gsng_mp of 0.5 that gives 300 pixels.
             ' Changing TBnw or TBend through other paths does not resize the bar here.
-            pic_blocco(Index).Width = TwipsToPixelsX(Int((MatBlocks(Index).TBdur + MatBlocks(Index).TBnw) * 60) / (gsng_zoom * gsng_mp))
+            pic_blocco(Index).Width = Int((MatBlocks(Index).TBdur + MatBlocks(Index).TBnw) * 60) / (gsng_zoom * gsng_mp)
 
         End Set
     End Property

@@ -324,6 +324,23 @@ Public Class ExampleTests
     End Sub
 
     <Fact>
+    Public Sub A14_NonWorkingBoxAndLinkMarkerClicks()
+        WithChart(Sub(c)
+                      c.NwMode = 0
+                      AddResources(c, 2)
+                      c.NwAdd(2, Base, 2, 0)
+                      Dim events As New List(Of String)
+                      AddHandler c.NwClick, Sub(s, e) events.Add("NwClick " & e.Index)
+                      AddHandler c.NwDblClick, Sub(s, e) events.Add("NwDblClick " & e.Index)
+                      AddHandler c.LinkClick, Sub(s, e) events.Add("LinkClick " & e.Index)
+                      Ui.Raise(c.pic_NW(1), "OnClick", EventArgs.Empty)
+                      Ui.Raise(c.pic_NW(1), "OnDoubleClick", EventArgs.Empty)
+                      Ui.Raise(c.pictest(0), "OnClick", EventArgs.Empty)
+                      Assert.Equal({"NwClick 1", "NwDblClick 1", "LinkClick 0"}, events)
+                  End Sub)
+    End Sub
+
+    <Fact>
     Public Sub A15_TimeLineAtTheCurrentTime()
         WithExample(True, Sub(f, c)
                               Assert.InRange(c.line_time.X1, X(c, Now) - 1, X(c, Now) + 1)

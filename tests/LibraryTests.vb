@@ -69,6 +69,9 @@ Public Class LibraryTests
                       Assert.Equal(Base.AddHours(5), c.TbRealEnd(2))
                       Assert.Equal(2, c.TbIndexFromID(2))
                       Assert.Equal(2, c.TbIndexFromKey("k2"))
+                      c.GanttToolTip = 0
+                      c.ToolTipRefresh(2)
+                      Assert.Equal(CStr(c.TBbeg(2)) & " - " & CStr(c.TbRealEnd(2)) & " Dur.: 02:00:00", c.ToolTip1.GetToolTip(c.pic_blocco(2)))
                       Assert.Equal(1, c.TbMove(1, 2, Base.AddHours(4)))
                       Assert.Equal(2, c.TbRes(1))
                       Assert.Equal(c.lbl_risorse(2).Top, c.pic_blocco(1).Top)
@@ -194,6 +197,7 @@ Public Class LibraryTests
                       Dim bar As Rectangle = c.RectangleToClient(c.pic_blocco(1).RectangleToScreen(c.pic_blocco(1).ClientRectangle))
                       Assert.Equal(Color.Red.ToArgb(), page.GetPixel(bar.Left + 3, bar.Top + 1).ToArgb())
                       Assert.Equal(0, c.GanttPrintMulti(Base, Base.AddMinutes(30)))
+                      Assert.Equal(0, c.GanttPrintMulti(Base, Base.AddDays(31)))
                       Assert.Equal(1, IO.Directory.GetFiles(folder).Length)
                       Dim frame As Double = (c.GanttFrameEnd - c.GanttFrameStart).TotalHours
                       Assert.Equal(1, c.GanttPrintMulti(Today.AddDays(1), Today.AddDays(1).AddHours(frame * 2.5)))

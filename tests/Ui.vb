@@ -40,7 +40,7 @@ Public Module Ui
         thread.IsBackground = True
         thread.SetApartmentState(ApartmentState.STA)
         thread.Start()
-        ready.WaitOne()
+        If Not ready.WaitOne(30000) Then Throw New TimeoutException("The UI thread did not start: is there a display?")
     End Sub
 
     Private Sub CloseDialogs(ByVal sender As Object, ByVal e As EventArgs)

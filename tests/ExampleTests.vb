@@ -28,13 +28,6 @@ Public Class ExampleTests
         Ui.Settle()
     End Sub
 
-    Private Shared Function Snapshot(ByVal control As Control) As Bitmap
-        Ui.Settle()
-        Dim b As New Bitmap(control.Width, control.Height)
-        control.DrawToBitmap(b, New Rectangle(Point.Empty, control.Size))
-        Return b
-    End Function
-
     ''' <summary>Minutes from the chart's start to a time, in pixels at the current zoom.</summary>
     Private Shared Function X(ByVal c As ScProOCX, ByVal time As Date) As Integer
         Return CInt((time - c.GanttIni).TotalMinutes / 10 * 2 ^ c.GanttZoom)
@@ -72,7 +65,7 @@ Public Class ExampleTests
                               Assert.Equal(10, CInt(symbol.Tag))
                               Assert.True(symbol.Region.IsVisible(symbol.Width \ 2, 1))
                               Assert.False(symbol.Region.IsVisible(1, symbol.Height - 2))
-                              Dim chart As Bitmap = Snapshot(c.pic_gantt)
+                              Dim chart As Bitmap = Ui.Snapshot(c.pic_gantt)
                               Dim nwX As Integer = X(c, c.NwBeg(1)) + 2
                               Assert.Equal(Color.FromArgb(255, 128, 128).ToArgb(), chart.GetPixel(nwX, c.lbl_risorse(1).Top + 5).ToArgb())
                               Assert.Equal(Color.Black.ToArgb(), chart.GetPixel(X(c, Today.AddDays(2)), c.lbl_risorse(4).Top + 5).ToArgb())
@@ -293,9 +286,9 @@ Public Class ExampleTests
     <Fact>
     Public Sub A13_CalendarStylesAndClicksWithTheDateUnderThePointer()
         WithExample(True, Sub(f, c)
-                              Dim days As Bitmap = Snapshot(c.pic_calendarioP)
+                              Dim days As Bitmap = Ui.Snapshot(c.pic_calendarioP)
                               c.CalRefresh(1)
-                              Dim weeks As Bitmap = Snapshot(c.pic_calendarioP)
+                              Dim weeks As Bitmap = Ui.Snapshot(c.pic_calendarioP)
                               Assert.NotEqual(Enumerable.Range(0, days.Width).Select(Function(i) days.GetPixel(i, 8).ToArgb()), Enumerable.Range(0, weeks.Width).Select(Function(i) weeks.GetPixel(i, 8).ToArgb()))
                               Dim clicked As New List(Of Date), doubled As New List(Of Date)
                               AddHandler c.CalClick, Sub(s, e) clicked.Add(e.CurDate)
@@ -346,7 +339,7 @@ Public Class ExampleTests
                               Assert.InRange(c.line_time.X1, X(c, Now) - 1, X(c, Now) + 1)
                               Assert.Same(c.ShapeContainer1, c.pic_gantt.Controls(0))
                               Assert.Equal(New Rectangle(c.line_time.X1, 0, 1, c.pic_gantt.Height + 1), c.ShapeContainer1.Bounds)
-                              Assert.Equal(Color.Red.ToArgb(), Snapshot(c.ShapeContainer1).GetPixel(0, 10).ToArgb())
+                              Assert.Equal(Color.Red.ToArgb(), Ui.Snapshot(c.ShapeContainer1).GetPixel(0, 10).ToArgb())
                               c.GanttIni = Today.AddDays(-1)
                               c.line_Timer.GetType().GetMethod("OnTick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c.line_Timer, {EventArgs.Empty})
                               Assert.InRange(c.line_time.X1, X(c, Now) - 1, X(c, Now) + 1)

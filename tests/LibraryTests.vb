@@ -108,21 +108,14 @@ Public Class LibraryTests
                       Dim x As Integer = c.pic_blocco(1).Right - 1
                       Dim y As Integer = c.pic_blocco(1).Bottom + 2
                       Assert.Equal(1, c.LinkShow())
-                      Assert.Equal(Color.Blue.ToArgb(), Snapshot(c.pic_gantt).GetPixel(x, y).ToArgb())
+                      Assert.Equal(Color.Blue.ToArgb(), Ui.Snapshot(c.pic_gantt).GetPixel(x, y).ToArgb())
                       c.LinkHide()
-                      Assert.NotEqual(Color.Blue.ToArgb(), Snapshot(c.pic_gantt).GetPixel(x, y).ToArgb())
+                      Assert.NotEqual(Color.Blue.ToArgb(), Ui.Snapshot(c.pic_gantt).GetPixel(x, y).ToArgb())
                       c.LinkShow()
                       c.LinkClear()
-                      Assert.NotEqual(Color.Blue.ToArgb(), Snapshot(c.pic_gantt).GetPixel(x, y).ToArgb())
+                      Assert.NotEqual(Color.Blue.ToArgb(), Ui.Snapshot(c.pic_gantt).GetPixel(x, y).ToArgb())
                   End Sub)
     End Sub
-
-    Private Shared Function Snapshot(ByVal control As Control) As Bitmap
-        Ui.Settle()
-        Dim b As New Bitmap(control.Width, control.Height)
-        control.DrawToBitmap(b, New Rectangle(Point.Empty, control.Size))
-        Return b
-    End Function
 
     <Fact>
     Public Sub B6_SchRunPlacesJobsInLinkOrder()

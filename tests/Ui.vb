@@ -62,6 +62,14 @@ Public Module Ui
         Next
     End Sub
 
+    ''' <summary>The control as it paints itself.</summary>
+    Public Function Snapshot(ByVal control As Control) As Bitmap
+        Settle()
+        Dim b As New Bitmap(control.Width, control.Height)
+        control.DrawToBitmap(b, New Rectangle(Point.Empty, control.Size))
+        Return b
+    End Function
+
     Public Function Find(Of T As Control)(ByVal parent As Control, ByVal name As String) As T
         Return CType(parent.Controls.Find(name, True).Single(), T)
     End Function

@@ -138,6 +138,10 @@ Public Class ExampleTests
                               Assert.Equal(start, c.pic_gantt.Left)
                               Ui.Raise(c.cmd_H, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
                               Dim top As Integer = c.pic_gantt.Top
+                              Press(c, "cmd_giu")
+                              Assert.Equal(top - c.lbl_risorse(1).Height, c.pic_gantt.Top)
+                              Press(c, "cmd_su")
+                              Assert.Equal(top, c.pic_gantt.Top)
                               Ui.Raise(c.Cmd_V, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0))
                               Ui.Raise(c.Cmd_V, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, 2, 12, 0))
                               Assert.True(c.pic_gantt.Top < top)

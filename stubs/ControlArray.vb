@@ -41,13 +41,13 @@ Namespace Compatibility.VB6
 
         Public Sub SetIndex(ByVal Element As T, ByVal Index As Short)
             Elements(Index) = Element
-            AddHandler Element.Click, AddressOf OnClick
-            AddHandler Element.DoubleClick, AddressOf OnDoubleClick
-            AddHandler Element.MouseDown, AddressOf OnMouseDown
-            AddHandler Element.MouseUp, AddressOf OnMouseUp
-            AddHandler Element.MouseMove, AddressOf OnMouseMove
-            AddHandler Element.Paint, AddressOf OnPaint
-            AddHandler Element.DragDrop, AddressOf OnDragDrop
+            AddHandler Element.Click, Sub(sender, e) RaiseEvent Click(sender, e)
+            AddHandler Element.DoubleClick, Sub(sender, e) RaiseEvent DoubleClick(sender, e)
+            AddHandler Element.MouseDown, Sub(sender, e) RaiseEvent MouseDown(sender, e)
+            AddHandler Element.MouseUp, Sub(sender, e) RaiseEvent MouseUp(sender, e)
+            AddHandler Element.MouseMove, Sub(sender, e) RaiseEvent MouseMove(sender, e)
+            AddHandler Element.Paint, Sub(sender, e) RaiseEvent Paint(sender, e)
+            AddHandler Element.DragDrop, Sub(sender, e) RaiseEvent DragDrop(sender, e)
             Hook(Element)
         End Sub
 
@@ -93,34 +93,6 @@ Namespace Compatibility.VB6
         Protected Overridable Sub Hook(ByVal Element As T)
         End Sub
 
-        Private Sub OnClick(ByVal sender As Object, ByVal e As EventArgs)
-            RaiseEvent Click(sender, e)
-        End Sub
-
-        Private Sub OnDoubleClick(ByVal sender As Object, ByVal e As EventArgs)
-            RaiseEvent DoubleClick(sender, e)
-        End Sub
-
-        Private Sub OnMouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
-            RaiseEvent MouseDown(sender, e)
-        End Sub
-
-        Private Sub OnMouseUp(ByVal sender As Object, ByVal e As MouseEventArgs)
-            RaiseEvent MouseUp(sender, e)
-        End Sub
-
-        Private Sub OnMouseMove(ByVal sender As Object, ByVal e As MouseEventArgs)
-            RaiseEvent MouseMove(sender, e)
-        End Sub
-
-        Private Sub OnPaint(ByVal sender As Object, ByVal e As PaintEventArgs)
-            RaiseEvent Paint(sender, e)
-        End Sub
-
-        Private Sub OnDragDrop(ByVal sender As Object, ByVal e As DragEventArgs)
-            RaiseEvent DragDrop(sender, e)
-        End Sub
-
     End Class
 
     Public Class LabelArray
@@ -152,11 +124,7 @@ Namespace Compatibility.VB6
         End Sub
 
         Protected Overrides Sub Hook(ByVal Element As PictureBox)
-            AddHandler Element.LoadCompleted, AddressOf OnLoadCompleted
-        End Sub
-
-        Private Sub OnLoadCompleted(ByVal sender As Object, ByVal e As AsyncCompletedEventArgs)
-            RaiseEvent LoadCompleted(sender, e)
+            AddHandler Element.LoadCompleted, Sub(sender, e) RaiseEvent LoadCompleted(sender, e)
         End Sub
 
     End Class

@@ -16,8 +16,10 @@ Public Class ExampleTests
                        f.Show()
                        Ui.Settle()
                        Dim c As ScProOCX = Chart(f)
-                       If open Then Press(c, "cmd_open")
-                       Ui.Messages.Clear()
+                       If open Then
+                           Press(c, "cmd_open")
+                           Ui.Messages.Clear()
+                       End If
                        test(f, c)
                    End Using
                End Sub)
@@ -35,21 +37,15 @@ Public Class ExampleTests
 
     <Fact>
     Public Sub A1_StartShowsTheControlFillingTheWindow()
-        Ui.Run(Sub()
-                   Ui.Messages.Clear()
-                   Using f As New example.Form1()
-                       f.Show()
-                       Ui.Settle()
-                       Dim c As ScProOCX = Chart(f)
-                       Assert.Equal(2, Ui.Messages.Count)
-                       Assert.StartsWith("Design license not available", Ui.Messages(0), StringComparison.Ordinal)
-                       Assert.Equal(f.Width - 10, c.Width)
-                       Assert.Equal(f.Height - 36, c.Height)
-                       For Each name As String In {"pic_calendarioP", "pic_risorse", "cmd_open", "cmd_zoomin", "pic_Hscroll", "pic_Vscroll"}
-                           Assert.True(Ui.Find(Of Control)(c, name).Visible, name)
-                       Next
-                   End Using
-               End Sub)
+        WithExample(False, Sub(f, c)
+                               Assert.Equal(2, Ui.Messages.Count)
+                               Assert.StartsWith("Design license not available", Ui.Messages(0), StringComparison.Ordinal)
+                               Assert.Equal(f.Width - 10, c.Width)
+                               Assert.Equal(f.Height - 36, c.Height)
+                               For Each name As String In {"pic_calendarioP", "pic_risorse", "cmd_open", "cmd_zoomin", "pic_Hscroll", "pic_Vscroll"}
+                                   Assert.True(Ui.Find(Of Control)(c, name).Visible, name)
+                               Next
+                           End Sub)
     End Sub
 
     <Fact>

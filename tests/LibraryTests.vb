@@ -32,6 +32,13 @@ Public Class LibraryTests
                       Assert.Equal(5, c.BarClear(5))
                       Assert.Equal(1, c.BarMax)
                       Assert.Equal(1, c.BarIndex(6))
+                      AddResources(c, 1)
+                      Assert.Equal(1, c.TbAdd(1, "k1", "Job 1", 1, Base, Base.AddDays(20), 2, 1, 6))
+                      Dim start As Date = Today
+                      c.GanttPan(1, start)
+                      Assert.Equal(1, c.TbMove(1, 1, Base.AddHours(3)))
+                      Assert.Equal(6, c.TbBar(1))
+                      Assert.Equal(Color.Lime.ToArgb(), c.pic_blocco(1).BackColor.ToArgb())
                   End Sub)
     End Sub
 
@@ -121,10 +128,11 @@ Public Class LibraryTests
     Public Sub B6_SchRunPlacesJobsInLinkOrder()
         WithChart(Sub(c)
                       AddResources(c, 2)
+                      c.BarAdd(2, "b2", "Plain", 0, 255, 0, 70, 0, "Arial", 8, 0, 0)
                       c.SchMode = 1
                       AddJob(c, 1, 1, 1, 3)
                       AddJob(c, 2, 2, 1, 2)
-                      AddJob(c, 3, 1, 1, 2)
+                      c.TbAdd(3, "k3", "Job 3", 1, Base.AddHours(1), Base.AddDays(20), 2, 1, 2)
                       c.LinkAdd(1, 2)
                       c.LinkAdd(2, 3)
                       Assert.Equal(3, c.SchRun())
@@ -148,6 +156,9 @@ Public Class LibraryTests
                       AddJob(c, 1, 1, 3, 4)
                       Assert.Equal(4, c.ResLoad(1, Base, Base.AddHours(10)), 3)
                       Assert.Equal(2, c.ResLoad(1, Base, Base.AddHours(5)), 3)
+                      Assert.Equal(4, c.ResLoad(1, Base.AddHours(3), Base.AddHours(8)), 3)
+                      Assert.Equal(4, c.ResLoad(1, Base.AddHours(2), Base.AddHours(7)), 3)
+                      Assert.Equal(4, c.ResLoad(1, Base.AddHours(3), Base.AddHours(7)), 3)
                   End Sub)
     End Sub
 

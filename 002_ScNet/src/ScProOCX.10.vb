@@ -158,7 +158,7 @@ errHandler:
         myresk = ResIndex(MatBlocks(max).IDres)
         mydifftime = VB6.PixelsToTwipsY(lbl_risorse(myresk).Top)
         altezzariga = VB6.PixelsToTwipsY(lbl_risorse(myresk).Height)
-        mybar = BarIndex(MatBlocks(max).IDbar)
+        mybar = MatBlocks(max).IDbar
         myStep = "WriteP"
         pic_blocco(max).Left = Y2
         pic_blocco(max).Top = VB6.TwipsToPixelsY(mydifftime)
@@ -188,7 +188,7 @@ errHandler:
         If myindex0 > 0 Then
             pic_blocco(max).Visible = True
             If gint_GanttNoSymbol = 0 Then
-                If CInt(picstart(max).Tag) > 0 Then
+                If IsNumeric(picstart(max).Tag) AndAlso CInt(picstart(max).Tag) > 0 Then
                     picstart(max).Visible = True
                 End If
             End If

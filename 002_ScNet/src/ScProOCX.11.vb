@@ -498,7 +498,7 @@ Partial Public Class ScProOCX
                     ToolTip1.SetToolTip(picstart(myTB), MatBlocks(myTB).TBbeg & " - " & mymess & " Dur.: " & ToOra(MatBlocks(myTB).TBdur + MatBlocks(myTB).TBavv))
                 End If
             End If
-            myws = BarIndex(MatBlocks(myTB).IDbar)
+            myws = MatBlocks(myTB).IDbar
             myTbPFinished = TbBarStyle(myTB, myws)
             TbRedim = myTB
 

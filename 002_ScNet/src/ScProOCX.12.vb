@@ -277,7 +277,7 @@ Partial Class ScProOCX
                                 ToolTip1.SetToolTip(picstart.Item(Index), MatBlocks(Index).TBbeg & " - " & new_end & " Dur.: " & ToOra(MatBlocks(Index).TBdur + MatBlocks(Index).TBavv))
                             End If
                         End If
-                        gint_picGraph = BarIndex(MatBlocks(Index).IDbar)
+                        gint_picGraph = MatBlocks(Index).IDbar
                         p1 = TbBarStyle(Index, gint_picGraph)
 
 

@@ -308,12 +308,12 @@ Partial Public Class ScProOCX
 
                     lsng_Carico = lsng_Carico + lsng_Dur
                 End If
-                If ldat_Inizio < Istart And ldat_Fine > Istart And ldat_Fine < Iend Then
+                If ldat_Inizio <= Istart And ldat_Fine > Istart And ldat_Fine < Iend Then
                     lsng_Dur = ResCapacity(Index, Istart, ldat_Fine)
 
                     lsng_Carico = lsng_Carico + lsng_Dur
                 End If
-                If ldat_Inizio > Istart And ldat_Inizio < Iend And ldat_Fine > Iend Then
+                If ldat_Inizio > Istart And ldat_Inizio < Iend And ldat_Fine >= Iend Then
                     lsng_Dur = ResCapacity(Index, ldat_Inizio, Iend)
 
                     lsng_Carico = lsng_Carico + lsng_Dur

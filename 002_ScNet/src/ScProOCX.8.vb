@@ -95,7 +95,7 @@ Partial Public Class ScProOCX : Inherits System.Windows.Forms.ContainerControl
                     int_index = ResIndex(IDres)
                     sng_top = CSng(VB6.PixelsToTwipsY(lbl_risorse(int_index).Top))
                     sng_height = CSng(VB6.PixelsToTwipsY(lbl_risorse(int_index).Height))
-                    int_y = BarIndex(MatBlocks(int_nb).IDbar)
+                    int_y = MatBlocks(int_nb).IDbar
                     ' Item 0 is positioned first, and then element int_nb is loaded.
                     With pic_blocco.Item(0)
                         .Left = CInt(sng_left)
@@ -365,7 +365,7 @@ error_exit:
                 pic_blocco(Index).Height = pic_blocco(int_2).Height
                 ' The moved control is restyled from its own bar, because the style follows the
                 ' block now stored at Index.
-                int_index = BarIndex(MatBlocks(Index).IDbar)
+                int_index = MatBlocks(Index).IDbar
                 Int_1 = TbBarStyle(Index, int_index)
                 If gint_GanttToolTip = 0 Then
                     ToolTip1.SetToolTip(pic_blocco(Index), ToolTip1.GetToolTip(pic_blocco(int_2)))

@@ -95,7 +95,7 @@ Partial Public Class ScProOCX
                     pic_blocco(i).SetBounds(zoomresult, VB6.TwipsToPixelsY(Single_From_Stat), Single_Dur_Stat, 0, Windows.Forms.BoundsSpecified.X Or Windows.Forms.BoundsSpecified.Y Or Windows.Forms.BoundsSpecified.Width)
 
                     'body colour
-                    j = BarIndex(MatBlocks(i).IDbar)
+                    j = MatBlocks(i).IDbar
                     my_hmax = TbBarStyle(i, j)
 
                     If gint_GanttNoSymbol = 0 Then
@@ -187,7 +187,7 @@ Partial Public Class ScProOCX
                     pic_blocco(i).SetBounds(zoomresult, VB6.TwipsToPixelsY(Single_From_Stat), Single_Dur_Stat, 0, Windows.Forms.BoundsSpecified.X Or Windows.Forms.BoundsSpecified.Y Or Windows.Forms.BoundsSpecified.Width)
 
                     'determino size barra
-                    j = BarIndex(MatBlocks(i).IDbar)
+                    j = MatBlocks(i).IDbar
                     my_hmax = TbBarStyle(i, j)
 
                     If gint_GanttNoSymbol = 0 Then
@@ -277,7 +277,7 @@ Partial Public Class ScProOCX
                 pic_blocco(i).CreateGraphics.Clear(pic_blocco(i).BackColor)
 
                 'body colour
-                j = BarIndex(MatBlocks(i).IDbar)
+                j = MatBlocks(i).IDbar
                 my_hmax = TbBarStyle(i, j)
 
 

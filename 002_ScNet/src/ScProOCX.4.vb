@@ -503,7 +503,7 @@ Partial Public Class ScProOCX
 
         ' gsng_GanttX comes from pic_gantt_MouseMove and is in twips, so it is brought back to
         ' pixels first.
-        data1 = DateAdd(DateInterval.Minute, gsng_GanttX * (gsng_zoom * gsng_mp / VB6.PixelsToTwipsX(1)), data0)
+        data1 = DateAdd(DateInterval.Minute, VB6.TwipsToPixelsX(gsng_GanttX) * (gsng_zoom * gsng_mp), data0)
 
 
         RaiseEvent GanttDblClick(Me, New GanttDblClickEventArgs(data1))

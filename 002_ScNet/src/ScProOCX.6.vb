@@ -551,7 +551,7 @@ Partial Public Class ScProOCX
             ' instead. The offset is the visible right edge in pixels times gsng_zoom*gsng_mp, in
             ' minutes. For example, with pic_gantt.Left at -200 px, pic_main 600 px wide and a
             ' factor of 0.5, the end is 400 minutes after the reference date.
-            GanttFrameEnd = DateAdd(DateInterval.Minute, CSng(-PixelsToTwipsX(pic_gantt.Left) + PixelsToTwipsX(pic_main.Width)) * (gsng_zoom * gsng_mp / PixelsToTwipsX(1)), If(gdat_GanttRef <> #1/1/2000#, gdat_GanttRef, gdat_GanttIni))
+            GanttFrameEnd = DateAdd(DateInterval.Minute, CSng(-pic_gantt.Left + pic_main.Width) * (gsng_zoom * gsng_mp), If(gdat_GanttRef <> #1/1/2000#, gdat_GanttRef, gdat_GanttIni))
         End Get
 
     End Property
@@ -561,7 +561,7 @@ Partial Public Class ScProOCX
         Get
             ' Unlike the frame end, the left edge is taken at the right side of pic_risorse, not
             ' at x 0. The date fallback is the same.
-            GanttFrameStart = DateAdd(DateInterval.Minute, CSng(-PixelsToTwipsX(pic_gantt.Left) + PixelsToTwipsX(pic_risorse.Width) + PixelsToTwipsX(pic_risorse.Left)) * (gsng_zoom * gsng_mp / PixelsToTwipsX(1)), If(gdat_GanttRef <> #1/1/2000#, gdat_GanttRef, gdat_GanttIni))
+            GanttFrameStart = DateAdd(DateInterval.Minute, CSng(-pic_gantt.Left + pic_risorse.Width + pic_risorse.Left) * (gsng_zoom * gsng_mp), If(gdat_GanttRef <> #1/1/2000#, gdat_GanttRef, gdat_GanttIni))
         End Get
 
     End Property

@@ -576,7 +576,7 @@ fakeexit:
         Next int_riga
         ' The click X, in twips, is converted back to minutes after the origin: 60 pixels with
         ' zoom*mp = 2 give 120 minutes.
-        OraAllora = DateAdd(DateInterval.Minute, gsng_GanttX * (gsng_zoom * gsng_mp / VB6.PixelsToTwipsX(1)), Oraora)
+        OraAllora = DateAdd(DateInterval.Minute, VB6.TwipsToPixelsX(gsng_GanttX) * (gsng_zoom * gsng_mp), Oraora)
 
         txt_tooltip.Visible = False
         RaiseEvent GanttClick(Me, New GanttClickEventArgs(OraAllora, gint_button))

@@ -179,11 +179,31 @@ Public Class ExampleTests
         Ui.Settle()
     End Sub
 
+    ''' <summary>Presses the mouse on a bar and tells whether a drag began; Escape ends it.</summary>
+    Private Shared Function DragStarts(ByVal bar As Control) As Boolean
+        Dim started As Boolean = False
+        Dim timer As New Windows.Forms.Timer With {.Interval = 200}
+        AddHandler timer.Tick, Sub()
+                                   started = True
+                                   timer.Stop()
+                                   Dim forms As Reflection.Assembly = GetType(Control).Assembly
+                                   Dim msg As Type = forms.GetType("System.Windows.Forms.Msg")
+                                   forms.GetType("System.Windows.Forms.XplatUI").GetMethod("PostMessage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static, Nothing, {GetType(IntPtr), msg, GetType(IntPtr), GetType(IntPtr)}, Nothing).Invoke(Nothing, {bar.Handle, [Enum].ToObject(msg, &H100), New IntPtr(27), IntPtr.Zero})
+                               End Sub
+        timer.Start()
+        Ui.Raise(bar, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0))
+        timer.Dispose()
+        Return started
+    End Function
+
     <Fact>
     Public Sub A8_DraggingAJobPlacesItAgainOrPutsItBack()
         WithExample(True, Sub(f, c)
                               Dim dropped As New List(Of Short)
+                              Dim refuse As Boolean = False
                               AddHandler c.TbAfterDrop, Sub(s, e) dropped.Add(e.Index)
+                              AddHandler c.TbBeforeDrag, Sub(s, e) e.Abort = refuse
+                              AddHandler c.TbBeforeDrop, Sub(s, e) e.Abort = refuse
                               Dim target As Date = Today.AddDays(5).AddHours(8)
                               Drag(c, 4, 3, target)
                               Assert.Equal(2, c.TbRes(4))
@@ -191,12 +211,21 @@ Public Class ExampleTests
                               Drag(c, 4, 1, target)
                               Assert.Equal(2, c.TbRes(4))
                               Assert.Equal(c.lbl_risorse(2).Top, c.pic_blocco(4).Top)
+                              refuse = True
+                              Assert.False(DragStarts(c.pic_blocco(4)))
+                              Drag(c, 4, 3, target)
+                              Assert.Equal(2, c.TbRes(4))
+                              refuse = False
                               Drag(c, 4, 3, target)
                               Assert.Equal(3, c.TbRes(4))
                               Assert.Equal(c.lbl_risorse(3).Top, c.pic_blocco(4).Top)
                               Assert.InRange((c.TBbeg(4) - target).TotalMinutes, -20, 20)
                               Assert.Equal({4S}, dropped)
                               c.GanttDropIn = 1
+                              refuse = True
+                              Drag(c, 5, 3, target.AddDays(-2))
+                              Assert.Equal(2, c.TbRes(5))
+                              refuse = False
                               Drag(c, 5, 3, target.AddDays(-2))
                               Assert.Equal(3, c.TbRes(5))
                               Assert.InRange((c.TBbeg(5) - target.AddDays(-2)).TotalMinutes, -20, 20)
@@ -214,6 +243,10 @@ Public Class ExampleTests
                               Assert.Equal({"Block: 48 Dreams", "Start: " & CStr(c.TBbeg(2)), "End: " & CStr(c.TbRealEnd(2)), "Duration: 05:00:00", "After: " & CStr(c.TbAva(2)), "Before : " & CStr(c.TBend(2))}, lines)
                               Ui.Raise(c.txt_tooltip, "OnDoubleClick", EventArgs.Empty)
                               Assert.False(c.txt_tooltip.Visible)
+                              Dim saved As Integer = 0
+                              f.Menu = New MainMenu({New MenuItem("Save", Sub() saved += 1, Shortcut.CtrlS)})
+                              Assert.True(CBool(c.GetType().GetMethod("ProcessCmdKey", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {New Message(), Keys.Control Or Keys.S})))
+                              Assert.Equal(1, saved)
                           End Sub)
     End Sub
 

@@ -29,7 +29,9 @@ Public Class SchedulingTests
         WithChart(Sub(c)
                       AddResources(c, 2)
                       c.GanttMode = 0
+                      Ui.Messages.Clear()
                       AddJob(c, 1, 1, 2, 3)
+                      Assert.Empty(Ui.Messages)
                       AddJob(c, 2, 1, 3, 3)
                       Assert.Equal(Base.AddHours(3), c.TBbeg(2))
                       Assert.Equal(1, c.TbMove(1, 2, Base.AddHours(5)))

@@ -491,9 +491,9 @@ errHandler:
                     myCount = mylevel + 1
                     For i = 1 To mylevel0
                         If myliv(1, i) = myindex Then
+                            myexists = 1
                             If Abs(myliv(2, i)) < Abs(myCount) Then
                                 myliv(2, i) = myCount
-                                myexists = 1
                             End If
                         End If
                     Next i
@@ -558,7 +558,7 @@ errHandler:
             tbRef = gdat_GanttRef
         End If
         ohmax = 24
-        ' One day spans 1440 minutes / (zoom * mp) twips.
+        ' One day spans 1440 minutes / (zoom * mp) pixels.
         h_day = ((60 * ohmax) / (gsng_zoom * gsng_mp)) ' lunghezza giorno totale
         min_day = (Hour(tbRef) * 60) + Minute(tbRef)
         TBlength = min_day / (gsng_zoom * gsng_mp) ' lunghezza primo giorno
@@ -579,6 +579,8 @@ errHandler:
             e.Graphics.DrawLine(mypen, x, y, x, y2)
             x1 = x1 + h_day
         Loop
+        mybrush.Dispose()
+        mypen.Dispose()
     End Sub
 
 #End Region

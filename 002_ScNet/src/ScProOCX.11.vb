@@ -137,6 +137,10 @@ Partial Public Class ScProOCX
         moy = mywidth / 3
         e.Graphics.DrawLine(bluePen, 0, moy, mox, moy)
 
+        myyext.Dispose()
+        bluePen.Dispose()
+        blueFont.Dispose()
+        blueBrush.Dispose()
     End Sub
     Private Sub calendarioW(ByRef mystyle As Short, ByRef e As System.Windows.Forms.PaintEventArgs)
         Dim myyext As New SolidBrush(pic_calendarioP.ForeColor)
@@ -232,6 +236,10 @@ Partial Public Class ScProOCX
         moy = 0
         e.Graphics.DrawLine(bluePen, 0, mywidth / 3, mox, mywidth / 3)
 
+        myyext.Dispose()
+        bluePen.Dispose()
+        blueFont.Dispose()
+        blueBrush.Dispose()
     End Sub
 
     Private Sub finestra()
@@ -345,6 +353,8 @@ Partial Public Class ScProOCX
 
         timeStrip()
 
+        myFillBrush.Dispose()
+        myPen.Dispose()
     End Sub
 
     Private Sub timeStrip()

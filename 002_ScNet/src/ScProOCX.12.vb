@@ -616,6 +616,9 @@ err_:
         PrintFrame.Close()
         GanttPrint = 1
 exi:
+        ' The print form is released on both paths; the bitmap stays with the clipboard.
+        GraphicsObject.Dispose()
+        PrintFrame.Dispose()
         Exit Function
 err_:
         MsgBox(Err.Description & "(" & Err.Number & ")")

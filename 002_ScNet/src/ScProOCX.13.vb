@@ -67,6 +67,7 @@ SaveError:
     Public Sub showabout()
         Dim frm As New frmAbout
         frm.ShowDialog()
+        frm.Dispose()
     End Sub
 
     Private Sub newtooltip(ByRef myindex As Short)
@@ -191,10 +192,15 @@ SaveError:
         pic_tooltip.Font = VB6.FontChangeSize(pic_tooltip.Font, txt_tooltip.Font.SizeInPoints)
         pic_tooltip.Font = VB6.FontChangeBold(pic_tooltip.Font, txt_tooltip.Font.Bold)
         pic_tooltip.Font = VB6.FontChangeItalic(pic_tooltip.Font, txt_tooltip.Font.Italic)
-        TextSize = pic_tooltip.CreateGraphics().MeasureString(mystring, TipFont)
-        ' The measured width is treated as points and scaled by the screen DPI. For example, 72 at
-        ' 96 dpi gives 96 pixels.
-        WidthPoints = TextSize.Width / 72.0F * pic_tooltip.CreateGraphics().DpiX
+        ' The text is measured in the tooltip box's font, which pic_tooltip now carries.
+        Using g As Graphics = pic_tooltip.CreateGraphics()
+            TextSize = g.MeasureString(mystring, pic_tooltip.Font)
+            ' The measured width is treated as points and scaled by the screen DPI. For example, 72
+            ' at 96 dpi gives 96 pixels.
+            WidthPoints = TextSize.Width / 72.0F * g.DpiX
+        End Using
+        TipFont.Dispose()
+        TipBrush.Dispose()
         WidthPixels = CInt(WidthPoints)
         ' This returns the larger of the new width and mysize, so successive calls keep a running
         ' maximum.

@@ -189,9 +189,9 @@ Partial Public Class ScProOCX
             nMax = TbMax
             n = UBound(MatStamp, 2)
             For I = 1 To nMax
-                ' An entry matches when its start lies in [StartDate, EndDate) or its end lies in
-                ' (StartDate, EndDate].
-                If (MatBlocks(I).TBbeg >= StartDate And MatBlocks(I).TBbeg < EndDate) Or (TbRealEnd(I) > StartDate And TbRealEnd(I) <= EndDate) Then
+                ' An entry matches when its start lies in [StartDate, EndDate), its end lies in
+                ' (StartDate, EndDate], or it covers the whole period.
+                If (MatBlocks(I).TBbeg >= StartDate And MatBlocks(I).TBbeg < EndDate) Or (TbRealEnd(I) > StartDate And TbRealEnd(I) <= EndDate) Or (MatBlocks(I).TBbeg < StartDate And TbRealEnd(I) > EndDate) Then
                     If (MatBlocks(I).IDres = IDres) Or (IDres = -1) Then
                         n += 1
                         ReDim Preserve MatStamp(8, n)
@@ -218,7 +218,7 @@ Partial Public Class ScProOCX
             n = UBound(MatStamp, 2)
             '     Non ordinati !!!(Ordina successivamente)
             For I = 1 To nMax
-                If (MatNonWork(I).NwBeg >= StartDate And MatNonWork(I).NwBeg < EndDate) Or (MatNonWork(I).NWend > StartDate And MatNonWork(I).NWend <= EndDate) Then
+                If (MatNonWork(I).NwBeg >= StartDate And MatNonWork(I).NwBeg < EndDate) Or (MatNonWork(I).NWend > StartDate And MatNonWork(I).NWend <= EndDate) Or (MatNonWork(I).NwBeg < StartDate And MatNonWork(I).NWend > EndDate) Then
                     If (MatNonWork(I).NwRes = IDres) Or (IDres = -1) Then
                         n += 1
                         ReDim Preserve MatStamp(8, n)
@@ -245,8 +245,7 @@ Partial Public Class ScProOCX
         '  Html - Intestazione
         TestoIntest = stampaHeader(TestoIntest, TestoFine)
 
-        ' WriteLine writes each string enclosed in double quotation marks.
-        WriteLine(FileNum, TestoIntest)
+        PrintLine(FileNum, TestoIntest)
 
         ' "XXX" marks that no resource group has been opened yet.
         OldRes = "XXX"
@@ -259,27 +258,27 @@ Partial Public Class ScProOCX
                     ' after the last. Mode 1 follows each resource header, and mode 2 is written
                     ' once per entry.
                     TestoBlocco = stampaBlocco(MatStamp, I, 0)
-                    WriteLine(FileNum, TestoBlocco)
+                    PrintLine(FileNum, TestoBlocco)
                 End If
                 TestoRisorse = stampaRisorsa(CStr(MatStamp(4, I)))  ' Chiude precedente e stampa header nuovo
                 OldRes = MatStamp(4, I)
-                WriteLine(FileNum, TestoRisorse)
+                PrintLine(FileNum, TestoRisorse)
 
                 TestoBlocco = stampaBlocco(MatStamp, I, 1)
-                WriteLine(FileNum, TestoBlocco)
+                PrintLine(FileNum, TestoBlocco)
             End If
 
             TestoBlocco = stampaBlocco(MatStamp, I, 2)
-            WriteLine(FileNum, TestoBlocco)
+            PrintLine(FileNum, TestoBlocco)
 
         Next
 
         If OldRes <> "XXX" Then
             TestoBlocco = stampaBlocco(MatStamp, I, 0)
-            WriteLine(FileNum, TestoBlocco)
+            PrintLine(FileNum, TestoBlocco)
         End If
         ' fine html
-        WriteLine(FileNum, "</BODY>" & vbCrLf & "</HTML>" & vbCrLf)
+        PrintLine(FileNum, "</BODY>" & vbCrLf & "</HTML>" & vbCrLf)
 
         ' Fine  -  chiude file
         FileClose(FileNum)

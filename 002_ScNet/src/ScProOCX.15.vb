@@ -109,8 +109,12 @@ Partial Public Class ScProOCX
         ' text starts at 20 - 10.4 = 9.6.
         sfont = e.Graphics.MeasureString("W", myfont)
         myh = lbl_risorse(index_control).Height * 0.5 - sfont.Height * 0.65
+        myfont.Dispose()
         myfont = lbl_risorse(index_control).Font
         e.Graphics.DrawString(lbl_risorse(index_control).Text, myfont, mybrush, 0, myh)
+        brush1.Dispose()
+        brush2.Dispose()
+        mybrush.Dispose()
     End Sub
     Private Sub lbl_scpro_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles lbl_scpro.Paint
         Dim sfont As SizeF
@@ -125,7 +129,7 @@ Partial Public Class ScProOCX
         Dim brush1 As New Drawing.Drawing2D.LinearGradientBrush(rectangle1, lbl_scpro.BackColor, BackColor.White, Drawing.Drawing2D.LinearGradientMode.Horizontal)
         brush1.WrapMode = Drawing2D.WrapMode.TileFlipX
         e.Graphics.FillRectangle(brush1, rectangle1)
-        myfont = New Font(Me.Font, FontStyle.Regular)
+        myfont = lbl_scpro.Font
         mybrush = New Drawing.SolidBrush(lbl_scpro.ForeColor)
 
         sfont = New SizeF
@@ -136,7 +140,8 @@ Partial Public Class ScProOCX
         myw = lbl_scpro.Width * 0.5 - sfont.Width * 0.65
         myfont = lbl_scpro.Font
         e.Graphics.DrawString(lbl_scpro.Text, myfont, mybrush, myw, myh)
-
+        brush1.Dispose()
+        mybrush.Dispose()
     End Sub
     Private Sub pic_risorse_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pic_risorse.Click
     End Sub

@@ -169,7 +169,13 @@ Partial Public Class ScProOCX
 			
 		End If
 		
-		picvirtualeS.Image = picvirtualeS.Image
+		' The shape, filled in the scratch box's back colour, becomes its image.
+		picvirtualeS.Image = New Bitmap(picvirtualeS.Width, picvirtualeS.Height)
+		If CInt(picstart(Index).Tag) > 0 Then
+			Using g As Graphics = Graphics.FromImage(picvirtualeS.Image), b As New SolidBrush(picvirtualeS.BackColor)
+				g.FillRegion(b, picvirtualeS.Region)
+			End Using
+		End If
 		picstart(Index).Image = picvirtualeS.Image
 		
 	End Sub
@@ -398,6 +404,8 @@ Partial Public Class ScProOCX
             x2 = x1 + pic_blocco(Sindex).Height / 6
             e.Graphics.DrawLine(p, x1, y1, x2, y2)
         End If
+        colore.Dispose()
+        p.Dispose()
     End Sub
     Private Sub cmd_clear_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmd_clear.Click
         Call GanttClear()
@@ -418,8 +426,8 @@ Partial Public Class ScProOCX
         End If
 
         If gint_GanttScrollMode = 2 Then
-            delta = VB6.PixelsToTwipsX(pic_gantt.Width)
-            ' zoom * mp converts twips to minutes, e.g. 1440 twips at 0.5 gives 720 minutes.
+            delta = pic_gantt.Width
+            ' zoom * mp converts pixels to minutes, e.g. 1440 pixels at 0.5 gives 720 minutes.
             ascissa = DateAdd(DateInterval.Minute, delta * (gsng_zoom * gsng_mp), gdat_GanttRef)
             Call asseX(2, ascissa)
         End If
@@ -549,6 +557,7 @@ Partial Public Class ScProOCX
         Dim f As New frmAbout
 
         f.ShowDialog()
+        f.Dispose()
     End Sub
     Private Sub cmd_lock_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmd_lock.Click
         If Me.GanttLock = 1 Then
@@ -583,8 +592,8 @@ Partial Public Class ScProOCX
 
         ' Mode 2 scrolls back only while the reference date is later than GanttIni.
         If gint_GanttScrollMode = 2 AndAlso GanttIni < gdat_GanttRef Then
-            ' Minutes back to GanttIni as twips, capped at one frame, e.g. 600 minutes at 0.5
-            ' gives 1200 twips; a frame of 1000 steps back 500 minutes.
+            ' Minutes back to GanttIni as pixels, capped at one frame, e.g. 600 minutes at 0.5
+            ' gives 1200 pixels; a frame of 1000 steps back 500 minutes.
             delta = DateDiff(DateInterval.Minute, GanttIni, gdat_GanttRef, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) / (gsng_zoom * gsng_mp)
             If delta > glng_frame Then delta = glng_frame
             ascissa = DateAdd(DateInterval.Minute, -delta * (gsng_zoom * gsng_mp), gdat_GanttRef)

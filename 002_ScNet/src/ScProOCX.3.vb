@@ -106,7 +106,9 @@ Partial Public Class ScProOCX
 		Else
 			oldbox = gdat_GanttIni
 		End If
-		Me.pic_gantt.CreateGraphics.Clear(pic_gantt.BackColor)
+		Using g As Graphics = Me.pic_gantt.CreateGraphics
+			g.Clear(pic_gantt.BackColor)
+		End Using
 		' pic_main stays hidden until Zoom has redrawn, and is shown again at the end.
 		pic_main.Visible = False
 		pic_gantt.Width = newframe
@@ -116,7 +118,7 @@ Partial Public Class ScProOCX
 			' The new reference is the old one plus the minutes for the distance the chart had
 			' scrolled left of the resource column.
 			gdat_GanttRef = DateAdd(DateInterval.Minute, ( _
-			- VB6.PixelsToTwipsX(pic_gantt.Left) + VB6.PixelsToTwipsX(pic_risorse.Width) + VB6.PixelsToTwipsX(pic_risorse.Left)) * (gsng_zoom * gsng_mp), oldbox)
+			- pic_gantt.Left + pic_risorse.Width + pic_risorse.Left) * (gsng_zoom * gsng_mp), oldbox)
 			pic_gantt.Left = VB6.TwipsToPixelsX(VB6.PixelsToTwipsX(pic_risorse.Left) + VB6.PixelsToTwipsX(pic_risorse.Width))
 			pic_calendario.Left = pic_gantt.Left
 		End If
@@ -128,11 +130,11 @@ Partial Public Class ScProOCX
 		If sposta = -1 Then
 			' The new reference is the old frame end minus the new width in minutes, so the
 			' rebuilt frame still ends at olddate.
-			gdat_GanttRef = DateAdd(DateInterval.Minute, -VB6.PixelsToTwipsX(pic_gantt.Width) * (gsng_zoom * gsng_mp), olddate)
+			gdat_GanttRef = DateAdd(DateInterval.Minute, -pic_gantt.Width * (gsng_zoom * gsng_mp), olddate)
 			' The old frame start saved in APPO1 lands exactly on the right edge of the resource
 			' column after the resize.
-			pic_gantt.Left = VB6.TwipsToPixelsX(VB6.PixelsToTwipsX(pic_risorse.Left) + VB6.PixelsToTwipsX(pic_risorse.Width) _
-			 - (DateDiff(DateInterval.Minute, gdat_GanttRef, APPO1) / (gsng_zoom * gsng_mp)))
+			pic_gantt.Left = pic_risorse.Left + pic_risorse.Width _
+			 - (DateDiff(DateInterval.Minute, gdat_GanttRef, APPO1) / (gsng_zoom * gsng_mp))
 
 
 			pic_calendario.Left = pic_gantt.Left

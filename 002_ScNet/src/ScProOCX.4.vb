@@ -144,7 +144,7 @@ Partial Public Class ScProOCX
 
         myType = "Binding"
         myIndex = TbAdd(7, "id1", "64 Voyager", 4, DateAdd(DateInterval.Minute, 700, data1), DateAdd(DateInterval.Day, 10, data1), 26.666666, 1, 1, myType)
-        myIndex = TbAdd(40, "id1", "48 Dreams", 48, DateAdd(DateInterval.Minute, 700, data1), DateAdd(DateInterval.Day, 10, data1), 26.666666, 1, 1, myType)
+        myIndex = TbAdd(8, "id1", "48 Dreams", 4, DateAdd(DateInterval.Minute, 700, data1), DateAdd(DateInterval.Day, 10, data1), 26.666666, 1, 1, myType)
 
         GanttLink = 1
         LinkAdd(1, 4)
@@ -380,7 +380,9 @@ Partial Public Class ScProOCX
 
         ' A drag starts only when the chart is not locked and the left button is down.
         If gint_GanttLock = 0 And gint_button = 1 Then
-            RaiseEvent TbBeforeDrag(Me, New TbBeforeDragEventArgs(index, drOk))
+            Dim dragArgs As New TbBeforeDragEventArgs(index, drOk)
+            RaiseEvent TbBeforeDrag(Me, dragArgs)
+            drOk = dragArgs.Abort
             If drOk Then Exit Sub
             ' DoDragDrop does not return until the drag ends.
             pic_blocco(index).DoDragDrop(pic_blocco(index), DragDropEffects.Copy)

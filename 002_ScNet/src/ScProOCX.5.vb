@@ -143,7 +143,9 @@ Partial Public Class ScProOCX
 
         pausableflag = False
 
-        RaiseEvent TbBeforeDrop(Me, New TbBeforeDropEventArgs(idx_tbdop, pausableflag))
+        Dim dropArgs As New TbBeforeDropEventArgs(idx_tbdop, pausableflag)
+        RaiseEvent TbBeforeDrop(Me, dropArgs)
+        pausableflag = dropArgs.Abort
 
         If pausableflag Then Exit Sub
 
@@ -336,7 +338,9 @@ after_adjust:
 
         pausableflag = False
 
-        RaiseEvent TbBeforeDrop(Me, New TbBeforeDropEventArgs(idx_tbdop, pausableflag))
+        Dim dropArgs As New TbBeforeDropEventArgs(idx_tbdop, pausableflag)
+        RaiseEvent TbBeforeDrop(Me, dropArgs)
+        pausableflag = dropArgs.Abort
 
         If pausableflag Then Exit Sub
 
@@ -771,7 +775,7 @@ after_adjust2:
         'New_TbRes    index of new tb resource
         'New_TbBeg    new tb start time, optional. Default is recomputed on block old start time
 
-        Dim Old_Top_P, old_left_p As Short
+        Dim Old_Top_P, old_left_p As Integer
         Dim idx_vecchia_res_user1, idx_tbreker, idx_newres_user1, rstart As Short
 
         Dim Old_InizioTB_data As Date
@@ -787,7 +791,7 @@ after_adjust2:
             olddatbase = gdat_GanttIni
         End If
 
-        ' Twips are stored in Short, so positions beyond 32767 twips do not fit.
+        ' Twips are stored in Integer, as a block can lie beyond 32767 twips.
         Old_Top_P = VB6.PixelsToTwipsY(pic_blocco(Index).Top) 'top vecchio
         old_left_p = VB6.PixelsToTwipsX(pic_blocco(Index).Left) 'left vecchio
         idx_vecchia_res_user1 = MatBlocks(Index).IDres

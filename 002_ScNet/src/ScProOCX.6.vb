@@ -32,6 +32,8 @@ Partial Public Class ScProOCX
         BrushE = New LinearGradientBrush(RectangleE, pic_calendarioP.BackColor, Color.White, LinearGradientMode.Vertical)
         e.Graphics.FillRectangle(BrushS, RectangleS)
         e.Graphics.FillRectangle(BrushE, RectangleE)
+        BrushS.Dispose()
+        BrushE.Dispose()
 
 
         ' The background is painted before the style check, so an unknown style still leaves a

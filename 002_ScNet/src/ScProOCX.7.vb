@@ -110,7 +110,7 @@ Partial Public Class ScProOCX
                     NwAdd = 0
                     Exit Function
                 End If
-                If gdat_End > MatNonWork(myNw).NwBeg And gdat_End < MatNonWork(myNw).NWend Then
+                If gdat_End > MatNonWork(myNw).NwBeg And NwBeg < MatNonWork(myNw).NWend Then
                     NwAdd = 0
                     Exit Function
                 End If
@@ -380,6 +380,7 @@ Partial Public Class ScProOCX
         Dim MyStringBrush As New SolidBrush(pic_blocco.Item(TBIndex).ForeColor)
         ' Fon and MyStringBrush take the block's font and colour before the bar's settings are
         ' applied below.
+        Fon.Dispose()
         Fon = pic_blocco.Item(TBIndex).Font
         BarIdx = BarIndex(MyBar)
         If BarIdx > 0 Then
@@ -422,6 +423,7 @@ Partial Public Class ScProOCX
 
                     ' Fill rectangle.
                     e.Graphics.FillRectangle(GradientBrush, NewRectF)
+                    GradientBrush.Dispose()
                 End If
                 'NON VIENE GESTITO CON L'OGGETTO MATERIALE E IMPIANTO
                 If MatBarre(BarIdx).FillStyle > 0 And MatBarre(BarIdx).FillStyle < 53 Then
@@ -438,6 +440,7 @@ Partial Public Class ScProOCX
                     Height = .ClientRectangle.Height
 
                     e.Graphics.FillRectangle(BrushHatch, Spessore, Altezza, Width, Height)
+                    BrushHatch.Dispose()
 
                 End If
                 ' MATERIALI IMPIANTI
@@ -493,6 +496,9 @@ Partial Public Class ScProOCX
             End With
 
         End If
+        BrushColor.Dispose()
+        Blackpen.Dispose()
+        MyStringBrush.Dispose()
         If BarIdx = 0 Then
             TbBarStylePaint = 0
         Else

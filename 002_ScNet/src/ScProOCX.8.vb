@@ -126,7 +126,6 @@ Partial Public Class ScProOCX : Inherits System.Windows.Forms.ContainerControl
 
                     Else
                         IntIdnuovo = TbBarStyle(int_nb, int_y)
-                        MsgBox(IntIdnuovo)
                         ' In this mode the task keeps its requested time and counts as placed.
                         IntIdnuovo = int_nb
 
@@ -306,13 +305,16 @@ error_exit:
                     pic_NW.Item(Index).Height = pic_NW.Item(int_index2).Height
                 End If
             End If
-            ReDim Preserve MatNonWork(int_index2 - 1)
-            If NwMode = 0 Then
-                pic_NW.Unload(int_index2)
+            ' As in TbClear, an Index past the last period removes nothing and returns 0.
+            If Index <= int_index2 Then
+                ReDim Preserve MatNonWork(int_index2 - 1)
+                If NwMode = 0 Then
+                    pic_NW.Unload(int_index2)
+                End If
+                NwClear = Index
+            Else
+                NwClear = 0
             End If
-
-
-            NwClear = Index
         End If
         If NwMode = 1 Then
             ' In NwMode 1 periods are not controls, so the view is redrawn instead.

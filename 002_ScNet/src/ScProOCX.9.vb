@@ -90,7 +90,9 @@ Partial Public Class ScProOCX
                     ' 0 h gives 105 min, which is 26.25 px at 4 min/px.
                     Single_Dur_Stat = Int((MatBlocks(i).TBdur + MatBlocks(i).TBavv + MatBlocks(i).TBnw) * 60) / (gsng_zoom * gsng_mp)
 
-                    pic_blocco(i).CreateGraphics.Clear(pic_blocco(i).BackColor)
+                    Using g As Graphics = pic_blocco(i).CreateGraphics
+                        g.Clear(pic_blocco(i).BackColor)
+                    End Using
                     'resize barra
                     pic_blocco(i).SetBounds(zoomresult, VB6.TwipsToPixelsY(Single_From_Stat), Single_Dur_Stat, 0, Windows.Forms.BoundsSpecified.X Or Windows.Forms.BoundsSpecified.Y Or Windows.Forms.BoundsSpecified.Width)
 
@@ -174,10 +176,14 @@ Partial Public Class ScProOCX
 
                 'rigenero se stesso
                 'blocks loop
-                pic_gantt.CreateGraphics.Clear(pic_gantt.BackColor)
+                Using g As Graphics = pic_gantt.CreateGraphics
+                    g.Clear(pic_gantt.BackColor)
+                End Using
 
                 For i = 1 To myind
-                    pic_blocco(i).CreateGraphics.Clear(pic_blocco(i).BackColor)
+                    Using g As Graphics = pic_blocco(i).CreateGraphics
+                        g.Clear(pic_blocco(i).BackColor)
+                    End Using
                     'resize barra
                     zoomresult = DateDiff(DateInterval.Minute, _
                     TMP_GanttIni, _
@@ -274,7 +280,9 @@ Partial Public Class ScProOCX
                 'resize barra
                 pic_blocco(i).Width = Int((MatBlocks(i).TBdur + MatBlocks(i).TBavv + MatBlocks(i).TBnw) * 60) / (gsng_zoom * gsng_mp)
                 'vecchio nascondo/visualizzo cambia solo col ridimensionamento del Gantt (colore e simbolo verranno ereditati )
-                pic_blocco(i).CreateGraphics.Clear(pic_blocco(i).BackColor)
+                Using g As Graphics = pic_blocco(i).CreateGraphics
+                    g.Clear(pic_blocco(i).BackColor)
+                End Using
 
                 'body colour
                 j = MatBlocks(i).IDbar
@@ -467,6 +475,10 @@ Partial Public Class ScProOCX
             my_hpoint = my_hpoint + my_hwidth_old
         Loop
 
+        MyBr.Dispose()
+        mypen.Dispose()
+        myfont.Dispose()
+        myBrush.Dispose()
     End Sub
 
     ''' <summary>
@@ -663,6 +675,10 @@ Partial Public Class ScProOCX
         e.Graphics.DrawLine(mypen, 0, my_hwidth * 2 / 3, _
         mypt, my_hwidth * 2 / 3)
 
+        MyBr.Dispose()
+        mypen.Dispose()
+        myfont.Dispose()
+        myBrush.Dispose()
     End Sub
 
 #End Region

@@ -26,8 +26,8 @@ Partial Public Class ScProOCX
     End Sub
 
     ''' <summary>
-    ''' Shows or hides the task tooltip when Z is pressed. No return value is assigned, so the
-    ''' function always returns False and the key is never marked as handled.
+    ''' Shows or hides the task tooltip when Z is pressed, then hands the key on to the base
+    ''' processing, so the host's shortcuts and menu keys still work.
     ''' </summary>
     Protected Overrides Function ProcessCmdKey(ByRef msg As System.Windows.Forms.Message, ByVal keyData As System.Windows.Forms.Keys) As Boolean
 
@@ -62,6 +62,7 @@ Partial Public Class ScProOCX
 
 
         'FINE BLOCCO
+        ProcessCmdKey = MyBase.ProcessCmdKey(msg, keyData)
     End Function
 
 #Region "EVENT HANDLER"

@@ -9,6 +9,7 @@ Friend Class frmAbout
         ' Modal, so the About form waits until registration closes.
         Dim frm_register As New frm_register
         frm_register.ShowDialog()
+        frm_register.Dispose()
 
     End Sub
 	

@@ -182,12 +182,8 @@ SaveError:
         Dim WidthPoints As Single
         Dim WidthPixels As Integer
         Dim Result As Integer
-        Dim TipBrush As SolidBrush
-        Dim TipFont As Font
         Dim TextSize As SizeF
         TextSize = New SizeF()
-        TipFont = New Font(Me.Font, FontStyle.Regular)
-        TipBrush = New SolidBrush(pic_tooltip.ForeColor)
         pic_tooltip.Font = VB6.FontChangeName(pic_tooltip.Font, txt_tooltip.Font.Name)
         pic_tooltip.Font = VB6.FontChangeSize(pic_tooltip.Font, txt_tooltip.Font.SizeInPoints)
         pic_tooltip.Font = VB6.FontChangeBold(pic_tooltip.Font, txt_tooltip.Font.Bold)
@@ -199,8 +195,6 @@ SaveError:
             ' at 96 dpi gives 96 pixels.
             WidthPoints = TextSize.Width / 72.0F * g.DpiX
         End Using
-        TipFont.Dispose()
-        TipBrush.Dispose()
         WidthPixels = CInt(WidthPoints)
         ' This returns the larger of the new width and mysize, so successive calls keep a running
         ' maximum.

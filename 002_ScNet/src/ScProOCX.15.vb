@@ -138,7 +138,6 @@ Partial Public Class ScProOCX
         ' and 100 px of text, drawing starts 100 - 65 = 35 px from the left.
         myh = lbl_scpro.Height * 0.5 - sfont.Height * 0.65
         myw = lbl_scpro.Width * 0.5 - sfont.Width * 0.65
-        myfont = lbl_scpro.Font
         e.Graphics.DrawString(lbl_scpro.Text, myfont, mybrush, myw, myh)
         brush1.Dispose()
         mybrush.Dispose()

@@ -20,8 +20,7 @@ Partial Class ScProOCX
         Dim p1, dk As Short
         Dim nmaxa As Short
         Dim T() As TBlock
-        Dim newtbd, SetupTime, Calendar As Short
-        Dim gint_font As Short
+        Dim newtbd As Short
         Dim gstr_Setup As String
         Dim SetupCode As String
         Dim mes As Single
@@ -31,7 +30,6 @@ Partial Class ScProOCX
         Dim gint_picGraph As Short
         Dim icurr As Short
         Dim BlEnd As Date
-        Dim gsng_da As Single
         Dim gdat_start As Date
 
 

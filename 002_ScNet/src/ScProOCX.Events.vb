@@ -81,18 +81,17 @@ Partial Public Class ScProOCX
         Dim myfont As Font
         Dim mybrush As Drawing.SolidBrush
         Dim sfont As SizeF
-        Dim mycolor As Color
-        Dim myh, myw As Single
+        Dim myh As Single
 
         index_control = lbl_risorse.GetIndex(sender)
         ' The label is painted in two bands. The top band fades from BackColor to white and the
         ' bottom band fades from white back to BackColor. For a height of 40, each band is 19 px
         ' tall and they meet at y = 19.
         Dim rectangle1 As RectangleF = New RectangleF(0, 0, lbl_risorse(index_control).Width, lbl_risorse(index_control).Height / 2 - 1)
-        Dim brush1 As New Drawing.Drawing2D.LinearGradientBrush(rectangle1, lbl_risorse(index_control).BackColor, mycolor.White, Drawing.Drawing2D.LinearGradientMode.Vertical)
+        Dim brush1 As New Drawing.Drawing2D.LinearGradientBrush(rectangle1, lbl_risorse(index_control).BackColor, Color.White, Drawing.Drawing2D.LinearGradientMode.Vertical)
         myh = lbl_risorse(index_control).Height / 2 - 1
         Dim rectangle2 As RectangleF = New RectangleF(0, myh, lbl_risorse(index_control).Width, myh)
-        Dim brush2 As New Drawing.Drawing2D.LinearGradientBrush(rectangle2, mycolor.White, lbl_risorse(index_control).BackColor, Drawing.Drawing2D.LinearGradientMode.Vertical)
+        Dim brush2 As New Drawing.Drawing2D.LinearGradientBrush(rectangle2, Color.White, lbl_risorse(index_control).BackColor, Drawing.Drawing2D.LinearGradientMode.Vertical)
 
         ' With flipped tiling, the gradient is mirrored where the fill goes past the brush
         ' rectangle instead of starting again from its first color.
@@ -126,7 +125,7 @@ Partial Public Class ScProOCX
         ' The gradient spans 1.5 times the label width, so the right edge only gets two thirds of
         ' the way from BackColor to white. For a width of 200, the gradient runs over 300 px.
         Dim rectangle1 As RectangleF = New RectangleF(0, 0, lbl_scpro.Width * 1.5, lbl_scpro.Height)
-        Dim brush1 As New Drawing.Drawing2D.LinearGradientBrush(rectangle1, lbl_scpro.BackColor, BackColor.White, Drawing.Drawing2D.LinearGradientMode.Horizontal)
+        Dim brush1 As New Drawing.Drawing2D.LinearGradientBrush(rectangle1, lbl_scpro.BackColor, Color.White, Drawing.Drawing2D.LinearGradientMode.Horizontal)
         brush1.WrapMode = Drawing2D.WrapMode.TileFlipX
         e.Graphics.FillRectangle(brush1, rectangle1)
         myfont = lbl_scpro.Font

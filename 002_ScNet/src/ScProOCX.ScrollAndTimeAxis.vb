@@ -38,7 +38,7 @@ Partial Public Class ScProOCX
 	''' </summary>
 	Private Sub asseX(ByRef sposta As Short, Optional ByRef Newdate As Date = #1/1/2000#)
 		Dim str_sp As Short
-		Dim newfra, newframe As Double
+		Dim newframe As Double
 		Dim olddate, APPO1 As Date
 		'7 se siamo in scrolling prg
 		If gint_GanttScrollMode = 0 Then Exit Sub

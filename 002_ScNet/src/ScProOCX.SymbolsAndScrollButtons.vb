@@ -19,7 +19,6 @@ Partial Public Class ScProOCX
 		Dim shapecateg As Short
 		Dim dx As Short
 		Dim shapecolor As Short
-		Dim region1 As Integer
 		
 		
 		' Category is the tens digit of shape, e.g. 23 gives 2; categories other than 1 to 4 leave
@@ -206,7 +205,6 @@ Partial Public Class ScProOCX
 		Dim shapecateg As Short
 		Dim dx As Short
 		Dim shapecolor As Short
-		Dim region1 As Integer
 		
 		
 		' Tens digit selects the shape: 1 pentagon pointing down, 2 pentagon pointing up, 3

@@ -113,195 +113,195 @@ Module Modulo1
     Public Declare Function SetWindowRgn Lib "USER32" (ByVal hWnd As Integer, ByVal hRgn As Integer, ByVal bRedraw As Boolean) As Integer
 
     '  swap/copy plda mymat(primo) a mymat (secondo)
-    Public Sub swapBar(ByRef mymat() As Bars, ByRef id21 As Short, ByRef id22 As Short)
+    Public Sub swapBar(ByRef mymat() As Bars, ByRef index1 As Short, ByRef index2 As Short)
         Dim labar As Bars
         '
-        labar.ID = mymat(id21).ID
-        labar.Key = mymat(id21).Key                                             '
-        labar.Desc = mymat(id21).Desc ' 
-        labar.ForeColor = mymat(id21).ForeColor
-        labar.BackColor = mymat(id21).BackColor
-        labar.FillStyle = mymat(id21).FillStyle
-        labar.BarSize = mymat(id21).BarSize
-        labar.BarStyle = mymat(id21).BarStyle
-        labar.Font = mymat(id21).Font
-        labar.FontSize = mymat(id21).FontSize
-        labar.Alignment = mymat(id21).Alignment
-        labar.BarTextID = mymat(id21).BarTextID
-        labar.Fillcolor = mymat(id21).Fillcolor
+        labar.ID = mymat(index1).ID
+        labar.Key = mymat(index1).Key                                             '
+        labar.Desc = mymat(index1).Desc ' 
+        labar.ForeColor = mymat(index1).ForeColor
+        labar.BackColor = mymat(index1).BackColor
+        labar.FillStyle = mymat(index1).FillStyle
+        labar.BarSize = mymat(index1).BarSize
+        labar.BarStyle = mymat(index1).BarStyle
+        labar.Font = mymat(index1).Font
+        labar.FontSize = mymat(index1).FontSize
+        labar.Alignment = mymat(index1).Alignment
+        labar.BarTextID = mymat(index1).BarTextID
+        labar.Fillcolor = mymat(index1).Fillcolor
         '
-        mymat(id21).ID = mymat(id22).ID
-        mymat(id21).Key = mymat(id22).Key
-        mymat(id21).Desc = mymat(id22).Desc
-        mymat(id21).ForeColor = mymat(id22).ForeColor
-        mymat(id21).BackColor = mymat(id22).BackColor
-        mymat(id21).FillStyle = mymat(id22).FillStyle
-        mymat(id21).BarSize = mymat(id22).BarSize
-        mymat(id21).BarStyle = mymat(id22).BarStyle
-        mymat(id21).Font = mymat(id22).Font
-        mymat(id21).FontSize = mymat(id22).FontSize
-        mymat(id21).Alignment = mymat(id22).Alignment
-        mymat(id21).BarTextID = mymat(id22).BarTextID
-        mymat(id21).Fillcolor = mymat(id22).Fillcolor
+        mymat(index1).ID = mymat(index2).ID
+        mymat(index1).Key = mymat(index2).Key
+        mymat(index1).Desc = mymat(index2).Desc
+        mymat(index1).ForeColor = mymat(index2).ForeColor
+        mymat(index1).BackColor = mymat(index2).BackColor
+        mymat(index1).FillStyle = mymat(index2).FillStyle
+        mymat(index1).BarSize = mymat(index2).BarSize
+        mymat(index1).BarStyle = mymat(index2).BarStyle
+        mymat(index1).Font = mymat(index2).Font
+        mymat(index1).FontSize = mymat(index2).FontSize
+        mymat(index1).Alignment = mymat(index2).Alignment
+        mymat(index1).BarTextID = mymat(index2).BarTextID
+        mymat(index1).Fillcolor = mymat(index2).Fillcolor
         '
-        mymat(id22).ID = labar.ID
-        mymat(id22).Key = labar.Key
-        mymat(id22).Desc = labar.Desc
-        mymat(id22).ForeColor = labar.ForeColor
-        mymat(id22).BackColor = labar.BackColor
-        mymat(id22).FillStyle = labar.FillStyle
-        mymat(id22).BarSize = labar.BarSize
-        mymat(id22).BarStyle = labar.BarStyle
-        mymat(id22).Font = labar.Font
-        mymat(id22).FontSize = labar.FontSize
-        mymat(id22).Alignment = labar.Alignment
-        mymat(id22).BarTextID = labar.BarTextID
-        mymat(id22).Fillcolor = labar.Fillcolor
+        mymat(index2).ID = labar.ID
+        mymat(index2).Key = labar.Key
+        mymat(index2).Desc = labar.Desc
+        mymat(index2).ForeColor = labar.ForeColor
+        mymat(index2).BackColor = labar.BackColor
+        mymat(index2).FillStyle = labar.FillStyle
+        mymat(index2).BarSize = labar.BarSize
+        mymat(index2).BarStyle = labar.BarStyle
+        mymat(index2).Font = labar.Font
+        mymat(index2).FontSize = labar.FontSize
+        mymat(index2).Alignment = labar.Alignment
+        mymat(index2).BarTextID = labar.BarTextID
+        mymat(index2).Fillcolor = labar.Fillcolor
     End Sub
     ''' <summary>
     ''' Same field-by-field swap as swapBar; a field added to Resources must be added to all three
     ''' groups.
     ''' </summary>
-    Public Sub swapRes(ByRef mymat() As Resources, ByRef id21 As Short, ByRef id22 As Short)
+    Public Sub swapRes(ByRef mymat() As Resources, ByRef index1 As Short, ByRef index2 As Short)
         Dim lares As Resources
 
-        lares.ID = mymat(id21).ID
-        lares.Key = mymat(id21).Key                                             '
-        lares.Desc = mymat(id21).Desc ' 
-        lares.Group = mymat(id21).Group
-        lares.PrimaryDur = mymat(id21).PrimaryDur
-        lares.SecondaryDur = mymat(id21).SecondaryDur
-        lares.ResMode = mymat(id21).ResMode
-        lares.ResEff = mymat(id21).ResEff
+        lares.ID = mymat(index1).ID
+        lares.Key = mymat(index1).Key                                             '
+        lares.Desc = mymat(index1).Desc ' 
+        lares.Group = mymat(index1).Group
+        lares.PrimaryDur = mymat(index1).PrimaryDur
+        lares.SecondaryDur = mymat(index1).SecondaryDur
+        lares.ResMode = mymat(index1).ResMode
+        lares.ResEff = mymat(index1).ResEff
         '
-        mymat(id21).ID = mymat(id22).ID
-        mymat(id21).Key = mymat(id22).Key
-        mymat(id21).Desc = mymat(id22).Desc
-        mymat(id21).Group = mymat(id22).Group
-        mymat(id21).PrimaryDur = mymat(id22).PrimaryDur
-        mymat(id21).SecondaryDur = mymat(id22).SecondaryDur
-        mymat(id21).ResMode = mymat(id22).ResMode
-        mymat(id21).ResEff = mymat(id22).ResEff
+        mymat(index1).ID = mymat(index2).ID
+        mymat(index1).Key = mymat(index2).Key
+        mymat(index1).Desc = mymat(index2).Desc
+        mymat(index1).Group = mymat(index2).Group
+        mymat(index1).PrimaryDur = mymat(index2).PrimaryDur
+        mymat(index1).SecondaryDur = mymat(index2).SecondaryDur
+        mymat(index1).ResMode = mymat(index2).ResMode
+        mymat(index1).ResEff = mymat(index2).ResEff
 
-        mymat(id22).ID = lares.ID
-        mymat(id22).Key = lares.Key
-        mymat(id22).Desc = lares.Desc
-        mymat(id22).Group = lares.Group
-        mymat(id22).PrimaryDur = lares.PrimaryDur
-        mymat(id22).SecondaryDur = lares.SecondaryDur
-        mymat(id22).ResMode = lares.ResMode
-        mymat(id22).ResEff = lares.ResEff
+        mymat(index2).ID = lares.ID
+        mymat(index2).Key = lares.Key
+        mymat(index2).Desc = lares.Desc
+        mymat(index2).Group = lares.Group
+        mymat(index2).PrimaryDur = lares.PrimaryDur
+        mymat(index2).SecondaryDur = lares.SecondaryDur
+        mymat(index2).ResMode = lares.ResMode
+        mymat(index2).ResEff = lares.ResEff
     End Sub
     ''' <summary>
     ''' Same field-by-field swap; a field added to NonWork must be added to all three groups.
     ''' </summary>
-    Public Sub swapNW(ByRef mymat() As NonWork, ByRef id21 As Short, ByRef id22 As Short)
+    Public Sub swapNW(ByRef mymat() As NonWork, ByRef index1 As Short, ByRef index2 As Short)
         Dim lanw As NonWork
 
-        lanw.NwRes = mymat(id21).NwRes
-        lanw.NwBeg = mymat(id21).NwBeg
-        lanw.NWend = mymat(id21).NWend
-        lanw.NwDur = mymat(id21).NwDur
-        lanw.NwType = mymat(id21).NwType
-        lanw.NwUser = mymat(id21).NwUser
-        lanw.NwBackColor = mymat(id21).NwBackColor
+        lanw.NwRes = mymat(index1).NwRes
+        lanw.NwBeg = mymat(index1).NwBeg
+        lanw.NWend = mymat(index1).NWend
+        lanw.NwDur = mymat(index1).NwDur
+        lanw.NwType = mymat(index1).NwType
+        lanw.NwUser = mymat(index1).NwUser
+        lanw.NwBackColor = mymat(index1).NwBackColor
 
-        mymat(id21).NwRes = mymat(id22).NwRes
-        mymat(id21).NwBeg = mymat(id22).NwBeg
-        mymat(id21).NWend = mymat(id22).NWend
-        mymat(id21).NwDur = mymat(id22).NwDur
-        mymat(id21).NwType = mymat(id22).NwType
-        mymat(id21).NwUser = mymat(id22).NwUser
-        mymat(id21).NwBackColor = mymat(id22).NwBackColor
+        mymat(index1).NwRes = mymat(index2).NwRes
+        mymat(index1).NwBeg = mymat(index2).NwBeg
+        mymat(index1).NWend = mymat(index2).NWend
+        mymat(index1).NwDur = mymat(index2).NwDur
+        mymat(index1).NwType = mymat(index2).NwType
+        mymat(index1).NwUser = mymat(index2).NwUser
+        mymat(index1).NwBackColor = mymat(index2).NwBackColor
 
 
-        mymat(id22).NwRes = lanw.NwRes
-        mymat(id22).NwBeg = lanw.NwBeg
-        mymat(id22).NWend = lanw.NWend
-        mymat(id22).NwDur = lanw.NwDur
-        mymat(id22).NwType = lanw.NwType
-        mymat(id22).NwUser = lanw.NwUser
-        mymat(id22).NwBackColor = lanw.NwBackColor
+        mymat(index2).NwRes = lanw.NwRes
+        mymat(index2).NwBeg = lanw.NwBeg
+        mymat(index2).NWend = lanw.NWend
+        mymat(index2).NwDur = lanw.NwDur
+        mymat(index2).NwType = lanw.NwType
+        mymat(index2).NwUser = lanw.NwUser
+        mymat(index2).NwBackColor = lanw.NwBackColor
 
     End Sub
     ''' <summary>
     ''' Same field-by-field swap; Blocks has the most fields, and any field left out here stays with
     ''' its old slot while the rest move.
     ''' </summary>
-    Public Sub swapBlock(ByRef mymat() As Blocks, ByRef id21 As Short, ByRef id22 As Short)
+    Public Sub swapBlock(ByRef mymat() As Blocks, ByRef index1 As Short, ByRef index2 As Short)
         Dim laBlock As Blocks
 
-        laBlock.ID = mymat(id21).ID
-        laBlock.Key = mymat(id21).Key                                             '
-        laBlock.Desc = mymat(id21).Desc ' 
-        laBlock.IDres = mymat(id21).IDres
-        laBlock.IDbar = mymat(id21).IDbar
-        laBlock.TBdur = mymat(id21).TBdur
-        laBlock.TBbeg = mymat(id21).TBbeg
-        laBlock.TBend = mymat(id21).TBend
-        laBlock.TBdis = mymat(id21).TBdis
-        laBlock.TBgroup = mymat(id21).TBgroup
-        laBlock.TBuser = mymat(id21).TBuser
-        laBlock.TBnw = mymat(id21).TBnw
-        laBlock.TbLocked = mymat(id21).TbLocked
-        laBlock.TBbook = mymat(id21).TBbook
-        laBlock.TBsetup = mymat(id21).TBsetup
-        laBlock.TBurgency = mymat(id21).TBurgency
-        laBlock.TBlevel = mymat(id21).TBlevel
-        laBlock.TBavv = mymat(id21).TBavv
-        laBlock.TBParam1 = mymat(id21).TBParam1
-        laBlock.TBParam2 = mymat(id21).TBParam2
-        laBlock.TBResLock = mymat(id21).TBResLock
-        laBlock.TBoverlap = mymat(id21).TBoverlap
+        laBlock.ID = mymat(index1).ID
+        laBlock.Key = mymat(index1).Key                                             '
+        laBlock.Desc = mymat(index1).Desc ' 
+        laBlock.IDres = mymat(index1).IDres
+        laBlock.IDbar = mymat(index1).IDbar
+        laBlock.TBdur = mymat(index1).TBdur
+        laBlock.TBbeg = mymat(index1).TBbeg
+        laBlock.TBend = mymat(index1).TBend
+        laBlock.TBdis = mymat(index1).TBdis
+        laBlock.TBgroup = mymat(index1).TBgroup
+        laBlock.TBuser = mymat(index1).TBuser
+        laBlock.TBnw = mymat(index1).TBnw
+        laBlock.TbLocked = mymat(index1).TbLocked
+        laBlock.TBbook = mymat(index1).TBbook
+        laBlock.TBsetup = mymat(index1).TBsetup
+        laBlock.TBurgency = mymat(index1).TBurgency
+        laBlock.TBlevel = mymat(index1).TBlevel
+        laBlock.TBavv = mymat(index1).TBavv
+        laBlock.TBParam1 = mymat(index1).TBParam1
+        laBlock.TBParam2 = mymat(index1).TBParam2
+        laBlock.TBResLock = mymat(index1).TBResLock
+        laBlock.TBoverlap = mymat(index1).TBoverlap
 
         '
-        mymat(id21).ID = mymat(id22).ID
-        mymat(id21).Key = mymat(id22).Key
-        mymat(id21).Desc = mymat(id22).Desc
-        mymat(id21).IDres = mymat(id22).IDres
-        mymat(id21).IDbar = mymat(id22).IDbar
-        mymat(id21).TBdur = mymat(id22).TBdur
-        mymat(id21).TBbeg = mymat(id22).TBbeg
-        mymat(id21).TBend = mymat(id22).TBend
-        mymat(id21).TBdis = mymat(id22).TBdis
-        mymat(id21).TBgroup = mymat(id22).TBgroup
-        mymat(id21).TBuser = mymat(id22).TBuser
-        mymat(id21).TBnw = mymat(id22).TBnw
-        mymat(id21).TbLocked = mymat(id22).TbLocked
-        mymat(id21).TBbook = mymat(id22).TBbook
-        mymat(id21).TBsetup = mymat(id22).TBsetup
-        mymat(id21).TBurgency = mymat(id22).TBurgency
-        mymat(id21).TBlevel = mymat(id22).TBlevel
-        mymat(id21).TBavv = mymat(id22).TBavv
-        mymat(id21).TBParam1 = mymat(id22).TBParam1
-        mymat(id21).TBParam2 = mymat(id22).TBParam2
-        mymat(id21).TBResLock = mymat(id22).TBResLock
-        mymat(id21).TBoverlap = mymat(id22).TBoverlap
+        mymat(index1).ID = mymat(index2).ID
+        mymat(index1).Key = mymat(index2).Key
+        mymat(index1).Desc = mymat(index2).Desc
+        mymat(index1).IDres = mymat(index2).IDres
+        mymat(index1).IDbar = mymat(index2).IDbar
+        mymat(index1).TBdur = mymat(index2).TBdur
+        mymat(index1).TBbeg = mymat(index2).TBbeg
+        mymat(index1).TBend = mymat(index2).TBend
+        mymat(index1).TBdis = mymat(index2).TBdis
+        mymat(index1).TBgroup = mymat(index2).TBgroup
+        mymat(index1).TBuser = mymat(index2).TBuser
+        mymat(index1).TBnw = mymat(index2).TBnw
+        mymat(index1).TbLocked = mymat(index2).TbLocked
+        mymat(index1).TBbook = mymat(index2).TBbook
+        mymat(index1).TBsetup = mymat(index2).TBsetup
+        mymat(index1).TBurgency = mymat(index2).TBurgency
+        mymat(index1).TBlevel = mymat(index2).TBlevel
+        mymat(index1).TBavv = mymat(index2).TBavv
+        mymat(index1).TBParam1 = mymat(index2).TBParam1
+        mymat(index1).TBParam2 = mymat(index2).TBParam2
+        mymat(index1).TBResLock = mymat(index2).TBResLock
+        mymat(index1).TBoverlap = mymat(index2).TBoverlap
 
 
         '
-        mymat(id22).ID = laBlock.ID
-        mymat(id22).Key = laBlock.Key
-        mymat(id22).Desc = laBlock.Desc
-        mymat(id22).IDres = laBlock.IDres
-        mymat(id22).IDbar = laBlock.IDbar
-        mymat(id22).TBdur = laBlock.TBdur
-        mymat(id22).TBbeg = laBlock.TBbeg
-        mymat(id22).TBend = laBlock.TBend
-        mymat(id22).TBdis = laBlock.TBdis
-        mymat(id22).TBgroup = laBlock.TBgroup
-        mymat(id22).TBuser = laBlock.TBuser
-        mymat(id22).TBnw = laBlock.TBnw
-        mymat(id22).TbLocked = laBlock.TbLocked
-        mymat(id22).TBbook = laBlock.TBbook
-        mymat(id22).TBsetup = laBlock.TBsetup
-        mymat(id22).TBurgency = laBlock.TBurgency
-        mymat(id22).TBlevel = laBlock.TBlevel
-        mymat(id22).TBavv = laBlock.TBavv
-        mymat(id22).TBParam1 = laBlock.TBParam1
-        mymat(id22).TBParam2 = laBlock.TBParam2
-        mymat(id22).TBResLock = laBlock.TBResLock
-        mymat(id22).TBoverlap = laBlock.TBoverlap
+        mymat(index2).ID = laBlock.ID
+        mymat(index2).Key = laBlock.Key
+        mymat(index2).Desc = laBlock.Desc
+        mymat(index2).IDres = laBlock.IDres
+        mymat(index2).IDbar = laBlock.IDbar
+        mymat(index2).TBdur = laBlock.TBdur
+        mymat(index2).TBbeg = laBlock.TBbeg
+        mymat(index2).TBend = laBlock.TBend
+        mymat(index2).TBdis = laBlock.TBdis
+        mymat(index2).TBgroup = laBlock.TBgroup
+        mymat(index2).TBuser = laBlock.TBuser
+        mymat(index2).TBnw = laBlock.TBnw
+        mymat(index2).TbLocked = laBlock.TbLocked
+        mymat(index2).TBbook = laBlock.TBbook
+        mymat(index2).TBsetup = laBlock.TBsetup
+        mymat(index2).TBurgency = laBlock.TBurgency
+        mymat(index2).TBlevel = laBlock.TBlevel
+        mymat(index2).TBavv = laBlock.TBavv
+        mymat(index2).TBParam1 = laBlock.TBParam1
+        mymat(index2).TBParam2 = laBlock.TBParam2
+        mymat(index2).TBResLock = laBlock.TBResLock
+        mymat(index2).TBoverlap = laBlock.TBoverlap
     End Sub
 
     ''' <summary>

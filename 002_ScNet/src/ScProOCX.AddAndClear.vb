@@ -328,7 +328,7 @@ error_exit:
         ' cancella file dal GANTT. Se la variabile è 0 allora pulizia completa,
         ' altrimenti cancellazione specifica corrisponde al numero della riga che va eliminata
         ' Parameters Index numero del blocco da eliminare. Corrisponde all'indice restituito
-        Dim Int_1, int_2, int_index, num As Short
+        Dim Int_1, int_last, int_index, num As Short
 
 
         ' A single deletion relies on the data and control arrays being in step; if they differ,
@@ -355,39 +355,39 @@ error_exit:
             pic_main.Visible = True
             LinkClear()
         Else
-            int_2 = UBound(MatBlocks)
+            int_last = UBound(MatBlocks)
             LinkClear(Index)
-            If Index < int_2 Then
+            If Index < int_last Then
                 'se non l'ultima allora swap; se l'ultima (da eliminare)
                 'allora azioni solo di ridimensionamento
-                swapBlock(MatBlocks, Index, int_2)
-                pic_blocco(Index).Left = pic_blocco(int_2).Left
-                pic_blocco(Index).Top = pic_blocco(int_2).Top
-                pic_blocco(Index).Width = pic_blocco(int_2).Width
-                pic_blocco(Index).Height = pic_blocco(int_2).Height
+                swapBlock(MatBlocks, Index, int_last)
+                pic_blocco(Index).Left = pic_blocco(int_last).Left
+                pic_blocco(Index).Top = pic_blocco(int_last).Top
+                pic_blocco(Index).Width = pic_blocco(int_last).Width
+                pic_blocco(Index).Height = pic_blocco(int_last).Height
                 ' The moved control is restyled from its own bar, because the style follows the
                 ' block now stored at Index.
                 int_index = MatBlocks(Index).IDbar
                 Int_1 = TbBarStyle(Index, int_index)
                 If gint_GanttToolTip = 0 Then
-                    ToolTip1.SetToolTip(pic_blocco(Index), ToolTip1.GetToolTip(pic_blocco(int_2)))
+                    ToolTip1.SetToolTip(pic_blocco(Index), ToolTip1.GetToolTip(pic_blocco(int_last)))
                     If gint_GanttNoSymbol = 0 Then
-                        ToolTip1.SetToolTip(picstart(Index), ToolTip1.GetToolTip(picstart(int_2)))
+                        ToolTip1.SetToolTip(picstart(Index), ToolTip1.GetToolTip(picstart(int_last)))
                     End If
                 End If
                 If gint_GanttNoSymbol = 0 Then
-                    picstart.Item(Index).Top = picstart.Item(int_2).Top
-                    picstart.Item(Index).Left = picstart.Item(int_2).Left
+                    picstart.Item(Index).Top = picstart.Item(int_last).Top
+                    picstart.Item(Index).Left = picstart.Item(int_last).Left
                     picstart.Item(Index).BringToFront()
                 End If
 
             End If
             ' An Index past the last block removes nothing, returns 0 and beeps.
-            If Index <= int_2 Then
-                ReDim Preserve MatBlocks(int_2 - 1)
-                pic_blocco.Unload(int_2)
+            If Index <= int_last Then
+                ReDim Preserve MatBlocks(int_last - 1)
+                pic_blocco.Unload(int_last)
                 If gint_GanttNoSymbol = 0 Then
-                    picstart.Unload(int_2)
+                    picstart.Unload(int_last)
                 End If
                 TbClear = 1
             Else
@@ -468,7 +468,7 @@ error_exit:
         ' cambi per  multiparent ( dynamic array della pilota contiene anche le attività
         ' da eliminare rispetto alla base dove il multiparent coinvolge più attività
         Dim int_work(6, 0) As Object
-        Dim int_ris, int_num, int_primo, int_2, int_idres, int_blocco As Short
+        Dim int_ris, int_num, int_primo, int_last, int_idres, int_blocco As Short
         Dim OraBeg As Date
         Dim int_allora, fine_gantt As Date
 
@@ -480,24 +480,24 @@ error_exit:
         For int_num = 1 To int_primo
             If pic_blocco.UBound >= int_num Then
                 If MatBlocks(int_num).TBgroup = mygroup Then
-                    int_2 = UBound(int_work, 2)
-                    ReDim Preserve int_work(6, int_2 + 1)
-                    int_work(1, int_2 + 1) = int_num
-                    int_work(2, int_2 + 1) = MatBlocks(int_num).TBbeg
-                    int_work(3, int_2 + 1) = VB6.PixelsToTwipsY(pic_blocco(int_num).Top)
-                    int_work(4, int_2 + 1) = VB6.PixelsToTwipsX(pic_blocco(int_num).Left)
-                    int_work(5, int_2 + 1) = MatBlocks(int_num).TBavv
-                    int_work(6, int_2 + 1) = MatBlocks(int_num).TBnw
+                    int_last = UBound(int_work, 2)
+                    ReDim Preserve int_work(6, int_last + 1)
+                    int_work(1, int_last + 1) = int_num
+                    int_work(2, int_last + 1) = MatBlocks(int_num).TBbeg
+                    int_work(3, int_last + 1) = VB6.PixelsToTwipsY(pic_blocco(int_num).Top)
+                    int_work(4, int_last + 1) = VB6.PixelsToTwipsX(pic_blocco(int_num).Left)
+                    int_work(5, int_last + 1) = MatBlocks(int_num).TBavv
+                    int_work(6, int_last + 1) = MatBlocks(int_num).TBnw
                 End If
             End If
         Next int_num
 
         ' Two members of a group on the same resource cannot share a start, so the group is
         ' refused before anything is moved.
-        int_2 = UBound(int_work, 2)
-        For int_num = 1 To int_2
+        int_last = UBound(int_work, 2)
+        For int_num = 1 To int_last
             int_idres = MatBlocks(CInt(int_work(1, int_num))).IDres
-            For int_primo = 1 To int_2
+            For int_primo = 1 To int_last
                 If int_primo <> int_num Then
                     If int_idres = MatBlocks(CInt(int_work(1, int_primo))).IDres Then
                         Return 0
@@ -514,7 +514,7 @@ error_exit:
         ' pass agrees, which leaves int_ris at the last allocated index, or when OraBeg passes the
         ' end of the window.
         Do
-            For int_num = 1 To int_2
+            For int_num = 1 To int_last
                 int_ris = TbAllocate(CShort(int_work(1, int_num)), OraBeg)
                 If int_ris = 0 Then
                     GoTo fakeexit
@@ -542,7 +542,7 @@ fakeexit:
         ' On failure every member gets back its start, position, TBavv and TBnw from the snapshot,
         ' so a rejected group leaves the chart as it was before the call.
         If int_ris = 0 Then
-            For int_num = 1 To int_2
+            For int_num = 1 To int_last
                 int_blocco = CShort(int_work(1, int_num))
                 MatBlocks(int_blocco).TBbeg = CDate(int_work(2, int_num))
                 pic_blocco(int_blocco).Top = CInt(VB6.TwipsToPixelsY(CDbl(int_work(3, int_num))))

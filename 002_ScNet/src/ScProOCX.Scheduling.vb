@@ -459,10 +459,10 @@ errHandler:
 
     Private Function calcoloPred(ByRef IDblocco As Short) As Short
         Dim i As Short
-        Dim myvar0 As Short
-        myvar0 = UBound(MatLinks)
+        Dim MaxLnk As Short
+        MaxLnk = UBound(MatLinks)
         calcoloPred = 0
-        For i = 1 To myvar0
+        For i = 1 To MaxLnk
             If MatLinks(i).IDTarget = IDblocco Then
                 calcoloPred = 1
                 Exit For
@@ -511,31 +511,31 @@ errHandler:
     End Sub
     Private Function calcoloPredMulti(ByRef IDblocco As Short) As Short
         Dim i As Short, z As Short
-        Dim myvar0 As Short, myvar1 As Short
+        Dim myPred As Short, lastPred As Short
         z = UBound(MatLinks)
         calcoloPredMulti = 0
-        myvar0 = 0
-        myvar1 = 0
+        myPred = 0
+        lastPred = 0
         For i = 1 To z
             If MatLinks(i).IDTarget = IDblocco Then
-                myvar0 = TbIndexFromID(MatLinks(i).IDSource)
-                If myvar1 > 0 Then
-                    If TbRealEnd(myvar0) > TbRealEnd(myvar1) Then
-                        myvar1 = myvar0
+                myPred = TbIndexFromID(MatLinks(i).IDSource)
+                If lastPred > 0 Then
+                    If TbRealEnd(myPred) > TbRealEnd(lastPred) Then
+                        lastPred = myPred
                     End If
                 Else
-                    myvar1 = myvar0
+                    lastPred = myPred
                 End If
             End If
         Next i
-        calcoloPredMulti = myvar1
+        calcoloPredMulti = lastPred
     End Function
     Private Function calcoloSucc(ByRef IDblocco As Short) As Short
         Dim i As Short
-        Dim myvar0 As Short
-        myvar0 = UBound(MatLinks)
+        Dim MaxLnk As Short
+        MaxLnk = UBound(MatLinks)
         calcoloSucc = 0
-        For i = 1 To myvar0
+        For i = 1 To MaxLnk
             If MatLinks(i).IDSource = IDblocco Then
                 ' This returns the ID, not the index, of the first successor found, or 0 when
                 ' there is none.

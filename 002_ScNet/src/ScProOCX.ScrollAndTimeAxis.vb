@@ -39,13 +39,13 @@ Partial Public Class ScProOCX
 	Private Sub asseX(ByRef sposta As Short, Optional ByRef Newdate As Date = #1/1/2000#)
 		Dim str_sp As Short
 		Dim newframe As Double
-		Dim olddate, APPO1 As Date
+		Dim olddate, oldFrameStart As Date
 		'7 se siamo in scrolling prg
 		If gint_GanttScrollMode = 0 Then Exit Sub
 		str_sp = 0
-		Dim xxx As Date
-		' xxx is the end of the whole window, glng_GanttWin days after gdat_GanttIni.
-		xxx = DateAdd(DateInterval.Day, glng_GanttWin, gdat_GanttIni)
+		Dim windowEnd As Date
+		' windowEnd is the end of the whole window, glng_GanttWin days after gdat_GanttIni.
+		windowEnd = DateAdd(DateInterval.Day, glng_GanttWin, gdat_GanttIni)
 		If glng_GanttWin = 0 Then Exit Sub
 		Dim strout As Double
 		strout = VB6.PixelsToTwipsX(pic_main.Width) - VB6.PixelsToTwipsX(pic_risorse.Width)
@@ -54,7 +54,7 @@ Partial Public Class ScProOCX
 		' Paging right starts only when the chart's right edge is within one twip of the visible
 		' area and the frame ends before the window end.
 		If strout > xy - 1 And sposta = 1 Then
-			If GanttFrameEnd < xxx Then
+			If GanttFrameEnd < windowEnd Then
 				str_sp = 1
 			End If
 		End If
@@ -67,7 +67,7 @@ Partial Public Class ScProOCX
 		End If
 		If Newdate <> #1/1/2000# Then
 			If sposta = 2 Then 'zoom
-				If Newdate < xxx Then str_sp = 1
+				If Newdate < windowEnd Then str_sp = 1
 			End If
 			If sposta = -2 Then
 				If DateDiff(DateInterval.Minute, GanttIni, Newdate) >= 0 Then str_sp = 1
@@ -87,7 +87,7 @@ Partial Public Class ScProOCX
 		End If
 		If sposta = -1 Then
 			olddate = GanttFrameEnd   'le due date vanno prese insieme!
-			APPO1 = GanttFrameStart
+			oldFrameStart = GanttFrameStart
 			newframe = DateDiff(DateInterval.Minute, GanttIni, olddate) / (gsng_zoom * gsng_mp)
 		End If
 		If sposta = 2 Then      'zoom
@@ -131,10 +131,10 @@ Partial Public Class ScProOCX
 			' The new reference is the old frame end minus the new width in minutes, so the
 			' rebuilt frame still ends at olddate.
 			gdat_GanttRef = DateAdd(DateInterval.Minute, -pic_gantt.Width * (gsng_zoom * gsng_mp), olddate)
-			' The old frame start saved in APPO1 lands exactly on the right edge of the resource
+			' The old frame start lands exactly on the right edge of the resource
 			' column after the resize.
 			pic_gantt.Left = pic_risorse.Left + pic_risorse.Width _
-			 - (DateDiff(DateInterval.Minute, gdat_GanttRef, APPO1) / (gsng_zoom * gsng_mp))
+			 - (DateDiff(DateInterval.Minute, gdat_GanttRef, oldFrameStart) / (gsng_zoom * gsng_mp))
 
 
 			pic_calendario.Left = pic_gantt.Left

@@ -21,24 +21,24 @@ Partial Class ScProOCX
         Dim nmaxa As Short
         Dim T() As TBlock
         Dim newtbd As Short
-        Dim gstr_Setup As String
+        Dim lstr_Setup As String
         Dim SetupCode As String
         Dim mes As Single
         Dim BlDur As Single
         Dim BlSetup, avv, SetupFull As Single
         Dim new_end As Date
-        Dim gint_picGraph As Short
+        Dim lint_picGraph As Short
         Dim icurr As Short
         Dim BlEnd As Date
-        Dim gdat_start As Date
+        Dim ldat_start As Date
 
 
         ' Pixel positions are measured from GanttRef when it is set, else from GanttIni;
         ' #1/1/2000# throughout means "not set".
         If gdat_GanttRef <> #1/1/2000# Then
-            gdat_start = gdat_GanttRef
+            ldat_start = gdat_GanttRef
         Else
-            gdat_start = gdat_GanttIni
+            ldat_start = gdat_GanttIni
         End If
 
         icurr = MatBlocks(Index).IDres
@@ -171,10 +171,10 @@ Partial Class ScProOCX
 
             If i = 0 Then
                 BlEnd = New_Beg
-                gstr_Setup = "-1"
+                lstr_Setup = "-1"
             Else
                 BlEnd = T(i).BLend
-                gstr_Setup = T(i).BLimpo
+                lstr_Setup = T(i).BLimpo
             End If
             ' A gap that began before New_Beg is used from New_Beg on only if the next block
             ' starts after New_Beg; otherwise the whole gap lies too early and is skipped.
@@ -218,7 +218,7 @@ Partial Class ScProOCX
                 ' A block following one with the same setup code needs only the secondary setup;
                 ' for i = 0 the code is "-1", so the gap before the first block takes the full
                 ' setup unless TBsetup is "-1".
-                If gstr_Setup = MatBlocks(Index).TBsetup Then
+                If lstr_Setup = MatBlocks(Index).TBsetup Then
 
                     BlSetup = avv
                 Else
@@ -251,7 +251,7 @@ Partial Class ScProOCX
                         ' Minutes from chart start divided by gsng_zoom * gsng_mp give pixels;
                         ' with the defaults (1 * 10) a block 600 minutes after start sits at 60
                         ' px.
-                        pic_blocco.Item(Index).Left = DateDiff(DateInterval.Minute, gdat_start, New_Beg) / (gsng_zoom * gsng_mp)
+                        pic_blocco.Item(Index).Left = DateDiff(DateInterval.Minute, ldat_start, New_Beg) / (gsng_zoom * gsng_mp)
                         pic_blocco.Item(Index).Width = Int((BlDur + BlSetup) * 60) / (gsng_zoom * gsng_mp)
 
                         ' Clearing TBnw and storing the chosen setup in TBavv makes the block end
@@ -275,8 +275,8 @@ Partial Class ScProOCX
                                 ToolTip1.SetToolTip(picstart.Item(Index), MatBlocks(Index).TBbeg & " - " & new_end & " Dur.: " & ToOra(MatBlocks(Index).TBdur + MatBlocks(Index).TBavv))
                             End If
                         End If
-                        gint_picGraph = MatBlocks(Index).IDbar
-                        p1 = TbBarStyle(Index, gint_picGraph)
+                        lint_picGraph = MatBlocks(Index).IDbar
+                        p1 = TbBarStyle(Index, lint_picGraph)
 
 
                         If Index > 0 Then

@@ -87,7 +87,7 @@ Partial Public Class ScProOCX
     Public Function NwAdd(ByVal NwRes As Short, ByRef NwBeg As Date, ByRef NwDur As Single, ByRef NwType As Short, Optional ByRef NwUser As String = "") As Short
         Dim MaxNw As Short
         Dim myNw As Short, NwIndex As Short
-        Dim gdat_End As Date
+        Dim ldat_End As Date
         Dim ldat_Start As Date
         Dim lsng_TmLeft As Single, lsng_TmTop As Single
         Dim lsng_TmWidth As Single, lsng_TmHeight As Single
@@ -96,7 +96,7 @@ Partial Public Class ScProOCX
         If gdat_GanttRef <> #1/1/2000# Then ldat_Start = gdat_GanttRef Else ldat_Start = gdat_GanttIni
         MaxNw = UBound(MatNonWork)
         ' NwDur is in hours and is added as minutes. For example, 1.5 becomes 90 minutes.
-        gdat_End = DateAdd("n", NwDur * 60, NwBeg)
+        ldat_End = DateAdd("n", NwDur * 60, NwBeg)
         NwIndex = ResIndex(NwRes)
         ' ResIndex returns 0 when no resource matches, so 0 stops the add here.
         If NwIndex = 0 Then
@@ -110,7 +110,7 @@ Partial Public Class ScProOCX
                     NwAdd = 0
                     Exit Function
                 End If
-                If gdat_End > MatNonWork(myNw).NwBeg And NwBeg < MatNonWork(myNw).NWend Then
+                If ldat_End > MatNonWork(myNw).NwBeg And NwBeg < MatNonWork(myNw).NWend Then
                     NwAdd = 0
                     Exit Function
                 End If
@@ -123,7 +123,7 @@ Partial Public Class ScProOCX
         MatNonWork(MaxNw).NwType = NwType
         MatNonWork(MaxNw).NwDur = NwDur
         MatNonWork(MaxNw).NwBeg = NwBeg
-        MatNonWork(MaxNw).NWend = gdat_End
+        MatNonWork(MaxNw).NWend = ldat_End
         MatNonWork(MaxNw).NwUser = NwUser & ""
         ' The colour is element 0's colour at add time. A later change to NwBackColor does not
         ' rewrite stored entries.
@@ -147,7 +147,7 @@ Partial Public Class ScProOCX
         pic_NW(0).Top = lsng_TmTop
         pic_NW(0).Width = lsng_TmWidth
         pic_NW(0).Height = lsng_TmHeight
-        ToolTip1.SetToolTip(pic_NW(0), NwBeg & " - " & gdat_End & " Dur.: " & ToOra(NwDur))
+        ToolTip1.SetToolTip(pic_NW(0), NwBeg & " - " & ldat_End & " Dur.: " & ToOra(NwDur))
         pic_NW.Load(MaxNw)
         pic_NW.Item(MaxNw).Visible = True
 

@@ -92,7 +92,7 @@ Partial Public Class ScProOCX
         mysize = 8
         myvis = 0
         mystyle = 0
-        myIndex = BarAdd(CShort(myIndex), myKey, myText, mycb, mycf, mypat, myheight, myincr, myFont, mysize, myvis, mystyle)
+        myIndex = BarAdd(myIndex, myKey, myText, mycb, mycf, mypat, myheight, myincr, myFont, mysize, myvis, mystyle)
 
         myIndex = 2
         myKey = "id2"
@@ -106,7 +106,7 @@ Partial Public Class ScProOCX
         mysize = 8
         myvis = 0
         mystyle = 1
-        myIndex = BarAdd(CShort(myIndex), myKey, myText, mycb, mycf, mypat, myheight, myincr, myFont, mysize, myvis, mystyle)
+        myIndex = BarAdd(myIndex, myKey, myText, mycb, mycf, mypat, myheight, myincr, myFont, mysize, myvis, mystyle)
         'fine barre
 
         'inserisce nw

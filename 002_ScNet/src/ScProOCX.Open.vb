@@ -29,49 +29,49 @@ Partial Public Class ScProOCX
         Dim strWin As String = ""
         Dim strZoom As String = ""
         Dim strTimeLine As String = ""
-        Dim strBar1 As String = ""
-        Dim strBar2 As String = ""
-        Dim strBar3 As String = ""
-        Dim strBar4 As String = ""
-        Dim strBar5 As String = ""
-        Dim strBar6 As String = ""
+        Dim strBarID As String = ""
+        Dim strBarKey As String = ""
+        Dim strBarDesc As String = ""
+        Dim strBarForecolor As String = ""
+        Dim strBarBackcolor As String = ""
+        Dim strBarFillStyle As String = ""
         Dim strBarFillColor As String = ""
-        Dim strBar8 As String = ""
-        Dim strBar9 As String = ""
-        Dim strBar10 As String = ""
-        Dim strBar11 As String = ""
-        Dim strBar12 As String = ""
-        Dim strBar13 As String = ""
+        Dim strBarSize As String = ""
+        Dim strBarStyle As String = ""
+        Dim strBarFont As String = ""
+        Dim strBarFontSize As String = ""
+        Dim strBarAlignment As String = ""
+        Dim strBarTextID As String = ""
         Dim strResID As String = ""
         Dim strResKey As String = ""
-        Dim strRes3 As String = ""
-        Dim strRes4 As String = ""
+        Dim strResDesc As String = ""
+        Dim strResGroup As String = ""
         Dim strResForecolor As String = ""
         Dim strResBackcolor As String = ""
         Dim strResAlignment As String = ""
         Dim strResFont As String = ""
-        Dim strRes9 As String = ""
+        Dim strResFontSize As String = ""
         Dim strResPrimaryDur As String = ""
         Dim strResSecondaryDur As String = ""
         Dim strResMode As String = ""
         Dim strResEff As String = ""
-        Dim strNwID As String = ""
-        Dim strNw2 As String = ""
-        Dim strNw3 As String = ""
+        Dim strNwRes As String = ""
+        Dim strNwType As String = ""
+        Dim strNwDur As String = ""
         Dim strNwDate As String = ""
-        Dim strNw5 As String = ""
-        Dim strNw6 As String = ""
+        Dim strNwEnd As String = ""
+        Dim strNwUser As String = ""
         Dim strTbID As String = ""
         Dim strTbKey As String = ""
-        Dim strTb3 As String = ""
+        Dim strTbDesc As String = ""
         Dim strTbRes As String = ""
-        Dim strTb5 As String = ""
-        Dim strTb6 As String = ""
-        Dim strTb7 As String = ""
-        Dim strTb8 As String = ""
+        Dim strTbBar As String = ""
+        Dim strTbDur As String = ""
+        Dim strTbBeg As String = ""
+        Dim strTbEnd As String = ""
         Dim strTbAva As String = ""
-        Dim strTb10 As String = ""
-        Dim strTb11 As String = ""
+        Dim strTbNw As String = ""
+        Dim strTbGroup As String = ""
         Dim strTbUser As String = ""
         Dim strTbBook As String = ""
         Dim strTbSetup As String = ""
@@ -85,7 +85,7 @@ Partial Public Class ScProOCX
         Dim strTbOverlap As String = ""
         Dim strLnFrom As String = ""
         Dim strLnTo As String = ""
-        Dim strLn3 As String = ""
+        Dim strLnFlag As String = ""
 
         ' Any failed conversion below jumps to ErrOpen. This includes CShort outside
         ' -32768..32767, an empty field, and CDate or CSng on text the current culture cannot
@@ -128,22 +128,22 @@ Partial Public Class ScProOCX
                     intWin = CShort(strWin)
                     GanttZoom = CShort(strZoom)
                 Case "ST"
-                    Input(intFile, strBar1)
-                    Input(intFile, strBar2)
-                    Input(intFile, strBar3)
-                    Input(intFile, strBar4)
-                    Input(intFile, strBar5)
-                    Input(intFile, strBar6)
+                    Input(intFile, strBarID)
+                    Input(intFile, strBarKey)
+                    Input(intFile, strBarDesc)
+                    Input(intFile, strBarForecolor)
+                    Input(intFile, strBarBackcolor)
+                    Input(intFile, strBarFillStyle)
                     ' The seventh field is the fill colour, which BarAdd does not take. It is
                     ' applied by index once the bar exists.
                     Input(intFile, strBarFillColor)
-                    Input(intFile, strBar8)
-                    Input(intFile, strBar9)
-                    Input(intFile, strBar10)
-                    Input(intFile, strBar11)
-                    Input(intFile, strBar12)
-                    Input(intFile, strBar13)
-                    intIdx = BarAdd(CShort(strBar1), strBar2, strBar3, CInt(strBar4), CInt(strBar5), CShort(strBar6), CShort(strBar8), CShort(strBar9), strBar10, CShort(strBar11), CShort(strBar12), CShort(strBar13))
+                    Input(intFile, strBarSize)
+                    Input(intFile, strBarStyle)
+                    Input(intFile, strBarFont)
+                    Input(intFile, strBarFontSize)
+                    Input(intFile, strBarAlignment)
+                    Input(intFile, strBarTextID)
+                    intIdx = BarAdd(CShort(strBarID), strBarKey, strBarDesc, CInt(strBarForecolor), CInt(strBarBackcolor), CShort(strBarFillStyle), CShort(strBarSize), CShort(strBarStyle), strBarFont, CShort(strBarFontSize), CShort(strBarAlignment), CShort(strBarTextID))
                     BarFillColor(intIdx) = CInt(strBarFillColor)
                 Case "RS"
                     ' Each version appends fields to the end of the previous layout. A new version
@@ -152,36 +152,36 @@ Partial Public Class ScProOCX
                         Case "1.0", "1.2"
                             Input(intFile, strResID)
                             Input(intFile, strResKey)
-                            Input(intFile, strRes3)
-                            Input(intFile, strRes4)
+                            Input(intFile, strResDesc)
+                            Input(intFile, strResGroup)
                             Input(intFile, strResForecolor)
                             Input(intFile, strResBackcolor)
                             Input(intFile, strResAlignment)
                             Input(intFile, strResFont)
-                            Input(intFile, strRes9)
+                            Input(intFile, strResFontSize)
                         Case "2.0"
                             Input(intFile, strResID)
                             Input(intFile, strResKey)
-                            Input(intFile, strRes3)
-                            Input(intFile, strRes4)
+                            Input(intFile, strResDesc)
+                            Input(intFile, strResGroup)
                             Input(intFile, strResForecolor)
                             Input(intFile, strResBackcolor)
                             Input(intFile, strResAlignment)
                             Input(intFile, strResFont)
-                            Input(intFile, strRes9)
+                            Input(intFile, strResFontSize)
                             Input(intFile, strResPrimaryDur)
                             Input(intFile, strResSecondaryDur)
                             Input(intFile, strResMode)
                         Case "2.3", "3.0"
                             Input(intFile, strResID)
                             Input(intFile, strResKey)
-                            Input(intFile, strRes3)
-                            Input(intFile, strRes4)
+                            Input(intFile, strResDesc)
+                            Input(intFile, strResGroup)
                             Input(intFile, strResForecolor)
                             Input(intFile, strResBackcolor)
                             Input(intFile, strResAlignment)
                             Input(intFile, strResFont)
-                            Input(intFile, strRes9)
+                            Input(intFile, strResFontSize)
                             Input(intFile, strResPrimaryDur)
                             Input(intFile, strResSecondaryDur)
                             Input(intFile, strResMode)
@@ -194,7 +194,7 @@ Partial Public Class ScProOCX
                     ResBackcolor = System.Drawing.ColorTranslator.FromOle(CInt(strResBackcolor))
                     ResFont = VB6.Support.FontChangeName(ResFont, strResFont)
                     ResAlignment = CShort(strResAlignment)
-                    intIdx = ResAdd(CShort(strResID), strResKey, strRes3, strRes4)
+                    intIdx = ResAdd(CShort(strResID), strResKey, strResDesc, strResGroup)
                     ' Version 1.0 and 1.2 records carry no durations, mode or efficiency, so those
                     ' stay as ResAdd left them.
                     If strVersion = "2.0" Then
@@ -215,16 +215,16 @@ Partial Public Class ScProOCX
                     If GanttWin = 1 Then
                         GanttWin = intWin
                     End If
-                    Input(intFile, strNwID)
-                    Input(intFile, strNw2)
-                    Input(intFile, strNw3)
+                    Input(intFile, strNwRes)
+                    Input(intFile, strNwType)
+                    Input(intFile, strNwDur)
                     Input(intFile, strNwDate)
-                    Input(intFile, strNw5)
-                    Input(intFile, strNw6)
-                    strRec = "NW " & strNwID & " " & strNwDate
+                    Input(intFile, strNwEnd)
+                    Input(intFile, strNwUser)
+                    strRec = "NW " & strNwRes & " " & strNwDate
                     ' Fields are passed out of file order: the fourth is the date, the third
                     ' converts to Single and the second to Short.
-                    intIdx = NwAdd(CShort(strNwID), CDate(strNwDate), CSng(strNw3), CShort(strNw2), strNw6)
+                    intIdx = NwAdd(CShort(strNwRes), CDate(strNwDate), CSng(strNwDur), CShort(strNwType), strNwUser)
                 Case "TB"
                     If GanttWin = 1 Then
                         GanttWin = intWin
@@ -235,28 +235,28 @@ Partial Public Class ScProOCX
                         Case "1.0"
                             Input(intFile, strTbID)
                             Input(intFile, strTbKey)
-                            Input(intFile, strTb3)
+                            Input(intFile, strTbDesc)
                             Input(intFile, strTbRes)
-                            Input(intFile, strTb5)
-                            Input(intFile, strTb6)
-                            Input(intFile, strTb7)
-                            Input(intFile, strTb8)
+                            Input(intFile, strTbBar)
+                            Input(intFile, strTbDur)
+                            Input(intFile, strTbBeg)
+                            Input(intFile, strTbEnd)
                             Input(intFile, strTbAva)
-                            Input(intFile, strTb10)
-                            Input(intFile, strTb11)
+                            Input(intFile, strTbNw)
+                            Input(intFile, strTbGroup)
                             Input(intFile, strTbUser)
                         Case "1.2"
                             Input(intFile, strTbID)
                             Input(intFile, strTbKey)
-                            Input(intFile, strTb3)
+                            Input(intFile, strTbDesc)
                             Input(intFile, strTbRes)
-                            Input(intFile, strTb5)
-                            Input(intFile, strTb6)
-                            Input(intFile, strTb7)
-                            Input(intFile, strTb8)
+                            Input(intFile, strTbBar)
+                            Input(intFile, strTbDur)
+                            Input(intFile, strTbBeg)
+                            Input(intFile, strTbEnd)
                             Input(intFile, strTbAva)
-                            Input(intFile, strTb10)
-                            Input(intFile, strTb11)
+                            Input(intFile, strTbNw)
+                            Input(intFile, strTbGroup)
                             Input(intFile, strTbUser)
                             Input(intFile, strTbBook)
                             Input(intFile, strTbSetup)
@@ -266,15 +266,15 @@ Partial Public Class ScProOCX
                         Case "2.0"
                             Input(intFile, strTbID)
                             Input(intFile, strTbKey)
-                            Input(intFile, strTb3)
+                            Input(intFile, strTbDesc)
                             Input(intFile, strTbRes)
-                            Input(intFile, strTb5)
-                            Input(intFile, strTb6)
-                            Input(intFile, strTb7)
-                            Input(intFile, strTb8)
+                            Input(intFile, strTbBar)
+                            Input(intFile, strTbDur)
+                            Input(intFile, strTbBeg)
+                            Input(intFile, strTbEnd)
                             Input(intFile, strTbAva)
-                            Input(intFile, strTb10)
-                            Input(intFile, strTb11)
+                            Input(intFile, strTbNw)
+                            Input(intFile, strTbGroup)
                             Input(intFile, strTbUser)
                             Input(intFile, strTbBook)
                             Input(intFile, strTbSetup)
@@ -285,15 +285,15 @@ Partial Public Class ScProOCX
                         Case "2.3"
                             Input(intFile, strTbID)
                             Input(intFile, strTbKey)
-                            Input(intFile, strTb3)
+                            Input(intFile, strTbDesc)
                             Input(intFile, strTbRes)
-                            Input(intFile, strTb5)
-                            Input(intFile, strTb6)
-                            Input(intFile, strTb7)
-                            Input(intFile, strTb8)
+                            Input(intFile, strTbBar)
+                            Input(intFile, strTbDur)
+                            Input(intFile, strTbBeg)
+                            Input(intFile, strTbEnd)
                             Input(intFile, strTbAva)
-                            Input(intFile, strTb10)
-                            Input(intFile, strTb11)
+                            Input(intFile, strTbNw)
+                            Input(intFile, strTbGroup)
                             Input(intFile, strTbUser)
                             Input(intFile, strTbBook)
                             Input(intFile, strTbSetup)
@@ -307,15 +307,15 @@ Partial Public Class ScProOCX
                         Case "3.0"
                             Input(intFile, strTbID)
                             Input(intFile, strTbKey)
-                            Input(intFile, strTb3)
+                            Input(intFile, strTbDesc)
                             Input(intFile, strTbRes)
-                            Input(intFile, strTb5)
-                            Input(intFile, strTb6)
-                            Input(intFile, strTb7)
-                            Input(intFile, strTb8)
+                            Input(intFile, strTbBar)
+                            Input(intFile, strTbDur)
+                            Input(intFile, strTbBeg)
+                            Input(intFile, strTbEnd)
                             Input(intFile, strTbAva)
-                            Input(intFile, strTb10)
-                            Input(intFile, strTb11)
+                            Input(intFile, strTbNw)
+                            Input(intFile, strTbGroup)
                             Input(intFile, strTbUser)
                             Input(intFile, strTbBook)
                             Input(intFile, strTbSetup)
@@ -333,7 +333,7 @@ Partial Public Class ScProOCX
                     ' the sixth as Single, then the eleventh and the fifth as Short. The sixth is the
                     ' duration already scaled by the resource efficiency, which TbAdd applies again,
                     ' so it is passed unscaled.
-                    intIdx = TbAdd(CShort(strTbID), strTbKey, strTb3, CShort(strTbRes), CDate(strTb7), CDate(strTb8), CSng(strTb6) * ResEff(ResIndex(CShort(strTbRes))) / 100, CShort(strTb11), CShort(strTb5), strTbUser)
+                    intIdx = TbAdd(CShort(strTbID), strTbKey, strTbDesc, CShort(strTbRes), CDate(strTbBeg), CDate(strTbEnd), CSng(strTbDur) * ResEff(ResIndex(CShort(strTbRes))) / 100, CShort(strTbGroup), CShort(strTbBar), strTbUser)
                     TbAva(intIdx) = CDate(strTbAva)
                     ' From 1.2 on, records carry booking date, setup, urgency, level and lock
                     ' date.
@@ -366,7 +366,7 @@ Partial Public Class ScProOCX
                 Case "LN"
                     Input(intFile, strLnFrom)
                     Input(intFile, strLnTo)
-                    Input(intFile, strLn3)
+                    Input(intFile, strLnFlag)
                     ' Links name task blocks by ID and are resolved to indexes here. Both blocks'
                     ' TB records must therefore come earlier in the file.
                     intIdx = LinkAdd(TbIndexFromID(CShort(strLnFrom)), TbIndexFromID(CShort(strLnTo)))

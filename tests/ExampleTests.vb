@@ -361,7 +361,7 @@ Public Class ExampleTests
                       AddHandler c.LinkClick, Sub(s, e) events.Add("LinkClick " & e.Index)
                       Ui.Raise(c.pic_NW(1), "OnClick", EventArgs.Empty)
                       Ui.Raise(c.pic_NW(1), "OnDoubleClick", EventArgs.Empty)
-                      Ui.Raise(c.pictest(0), "OnClick", EventArgs.Empty)
+                      Ui.Raise(c.pic_link(0), "OnClick", EventArgs.Empty)
                       Assert.Equal({"NwClick 1", "NwDblClick 1", "LinkClick 0"}, events)
                   End Sub)
     End Sub

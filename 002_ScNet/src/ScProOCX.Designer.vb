@@ -30,7 +30,7 @@ Partial Class ScProOCX
     Friend WithEvents pic_calendario As System.Windows.Forms.Panel
     Friend WithEvents picvirtualeS As System.Windows.Forms.PictureBox
     Friend WithEvents pic_virtuale As System.Windows.Forms.PictureBox
-    Friend WithEvents _pictest_0 As System.Windows.Forms.PictureBox
+    Friend WithEvents _pic_link_0 As System.Windows.Forms.PictureBox
     Friend WithEvents _picstart_0 As System.Windows.Forms.PictureBox
     Friend WithEvents _pic_NW_0 As System.Windows.Forms.PictureBox
     Friend WithEvents _picstartB_0 As System.Windows.Forms.PictureBox
@@ -54,7 +54,7 @@ Partial Class ScProOCX
     Friend WithEvents pic_blocco As Microsoft.VisualBasic.Compatibility.VB6.PictureBoxArray
     Friend WithEvents picstart As Microsoft.VisualBasic.Compatibility.VB6.PictureBoxArray
     Friend WithEvents picstartB As Microsoft.VisualBasic.Compatibility.VB6.PictureBoxArray
-    Friend WithEvents pictest As Microsoft.VisualBasic.Compatibility.VB6.PictureBoxArray
+    Friend WithEvents pic_link As Microsoft.VisualBasic.Compatibility.VB6.PictureBoxArray
     Friend WithEvents ShapeContainer1 As Microsoft.VisualBasic.PowerPacks.ShapeContainer
 
     Public Event ToolTipStartChange As ToolTipStartChangeEventHandler

@@ -39,8 +39,8 @@ Partial Public Class ScProOCX
 		gint_curindex = Index
 	End Sub
 	
-    Private Sub pictest_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles pictest.Click
-        Dim Index As Short = pictest.GetIndex(eventSender)
+    Private Sub pic_link_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles pic_link.Click
+        Dim Index As Short = pic_link.GetIndex(eventSender)
         Dim call_idx As Short
         Dim resp_idx As Short
 
@@ -52,8 +52,8 @@ Partial Public Class ScProOCX
 
     End Sub
 
-    Private Sub pictest_DoubleClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles pictest.DoubleClick
-        Dim Index As Short = pictest.GetIndex(eventSender)
+    Private Sub pic_link_DoubleClick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles pic_link.DoubleClick
+        Dim Index As Short = pic_link.GetIndex(eventSender)
         Dim call_idx As Short
         Dim resp_idx As Short
 

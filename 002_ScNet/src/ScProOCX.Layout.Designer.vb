@@ -34,7 +34,7 @@ Partial Class ScProOCX
         Me.pic_gantt = New System.Windows.Forms.Panel
         Me.picvirtualeS = New System.Windows.Forms.PictureBox
         Me.pic_virtuale = New System.Windows.Forms.PictureBox
-        Me._pictest_0 = New System.Windows.Forms.PictureBox
+        Me._pic_link_0 = New System.Windows.Forms.PictureBox
         Me._picstart_0 = New System.Windows.Forms.PictureBox
         Me._pic_NW_0 = New System.Windows.Forms.PictureBox
         Me._picstartB_0 = New System.Windows.Forms.PictureBox
@@ -56,7 +56,7 @@ Partial Class ScProOCX
         Me.pic_blocco = New Microsoft.VisualBasic.Compatibility.VB6.PictureBoxArray(Me.components)
         Me.picstart = New Microsoft.VisualBasic.Compatibility.VB6.PictureBoxArray(Me.components)
         Me.picstartB = New Microsoft.VisualBasic.Compatibility.VB6.PictureBoxArray(Me.components)
-        Me.pictest = New Microsoft.VisualBasic.Compatibility.VB6.PictureBoxArray(Me.components)
+        Me.pic_link = New Microsoft.VisualBasic.Compatibility.VB6.PictureBoxArray(Me.components)
         Me.lbl_framing.SuspendLayout()
         Me.pic_Vscroll.SuspendLayout()
         Me.pic_Hscroll.SuspendLayout()
@@ -75,7 +75,7 @@ Partial Class ScProOCX
         CType(Me.pic_blocco, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.picstart, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.picstartB, System.ComponentModel.ISupportInitialize).BeginInit()
-        CType(Me.pictest, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.pic_link, System.ComponentModel.ISupportInitialize).BeginInit()
         '
         'ScProOCX
         '
@@ -512,25 +512,25 @@ Partial Class ScProOCX
         Me.pic_virtuale.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.pic_virtuale.Name = "pic_virtuale"
         '
-        '_pictest_0
+        '_pic_link_0
         '
-        Me._pictest_0.BackColor = System.Drawing.Color.Red
-        Me._pictest_0.Font = New System.Drawing.Font("Arial", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me._pictest_0.ForeColor = System.Drawing.Color.Red
-        Me._pictest_0.Size = New System.Drawing.Size(33, 41)
-        Me._pictest_0.Location = New System.Drawing.Point(72, 96)
-        Me._pictest_0.TabIndex = 29
-        Me._pictest_0.Tag = "Blocco"
-        Me._pictest_0.Visible = False
-        Me._pictest_0.Dock = System.Windows.Forms.DockStyle.None
-        Me._pictest_0.CausesValidation = True
-        Me._pictest_0.Enabled = True
-        Me._pictest_0.Cursor = System.Windows.Forms.Cursors.Default
-        Me._pictest_0.RightToLeft = System.Windows.Forms.RightToLeft.No
-        Me._pictest_0.TabStop = True
-        Me._pictest_0.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Normal
-        Me._pictest_0.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
-        Me._pictest_0.Name = "_pictest_0"
+        Me._pic_link_0.BackColor = System.Drawing.Color.Red
+        Me._pic_link_0.Font = New System.Drawing.Font("Arial", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me._pic_link_0.ForeColor = System.Drawing.Color.Red
+        Me._pic_link_0.Size = New System.Drawing.Size(33, 41)
+        Me._pic_link_0.Location = New System.Drawing.Point(72, 96)
+        Me._pic_link_0.TabIndex = 29
+        Me._pic_link_0.Tag = "Blocco"
+        Me._pic_link_0.Visible = False
+        Me._pic_link_0.Dock = System.Windows.Forms.DockStyle.None
+        Me._pic_link_0.CausesValidation = True
+        Me._pic_link_0.Enabled = True
+        Me._pic_link_0.Cursor = System.Windows.Forms.Cursors.Default
+        Me._pic_link_0.RightToLeft = System.Windows.Forms.RightToLeft.No
+        Me._pic_link_0.TabStop = True
+        Me._pic_link_0.SizeMode = System.Windows.Forms.PictureBoxSizeMode.Normal
+        Me._pic_link_0.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me._pic_link_0.Name = "_pic_link_0"
         '
         '_picstart_0
         '
@@ -840,7 +840,7 @@ Partial Class ScProOCX
         Me.pic_calendario.Controls.Add(Me.pic_calendarioP)
         Me.pic_gantt.Controls.Add(Me.picvirtualeS)
         Me.pic_gantt.Controls.Add(Me.pic_virtuale)
-        Me.pic_gantt.Controls.Add(Me._pictest_0)
+        Me.pic_gantt.Controls.Add(Me._pic_link_0)
         Me.pic_gantt.Controls.Add(Me._picstart_0)
         Me.pic_gantt.Controls.Add(Me._pic_NW_0)
         Me.pic_gantt.Controls.Add(Me._picstartB_0)
@@ -861,8 +861,8 @@ Partial Class ScProOCX
         Me.pic_blocco.SetIndex(Me._pic_blocco_0, CType(0, Short))
         Me.picstart.SetIndex(Me._picstart_0, CType(0, Short))
         Me.picstartB.SetIndex(Me._picstartB_0, CType(0, Short))
-        Me.pictest.SetIndex(Me._pictest_0, CType(0, Short))
-        CType(Me.pictest, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.pic_link.SetIndex(Me._pic_link_0, CType(0, Short))
+        CType(Me.pic_link, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.picstartB, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.picstart, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.pic_blocco, System.ComponentModel.ISupportInitialize).EndInit()

@@ -230,8 +230,8 @@ errHandler:
             pic_blocco.Unload(i)
             If gint_GanttNoSymbol = 0 Then picstart.Unload(i)
         Next i
-        For i = 1 To pictest.UBound
-            pictest.Unload(i)
+        For i = 1 To pic_link.UBound
+            pic_link.Unload(i)
         Next i
         z = UBound(MatBlocks)
         For i = 1 To z

@@ -489,7 +489,7 @@ Partial Public Class ScProOCX
         'mystyle=1 calendario su 2 linee
         'dim variabili
 
-        Dim myv1 As String, myv2 As String, myv3 As String
+        Dim mylabel As String, myLongFormat As String, myShortFormat As String
         Dim my_hwidth As Single, my_hwidth_old As Single
         Dim my_hpoint As Single  'punto di partenza del giorno di riferimento
         Dim Single_From_Stat As Single
@@ -520,11 +520,11 @@ Partial Public Class ScProOCX
         ' 13 cannot be a month, so a short date beginning with 13 means the day comes first. The
         ' formats below follow that order.
         If VB.Left(mystr, 2) = "13" Then
-            myv2 = "dd/mm/yy"
-            myv3 = "dd/mm"
+            myLongFormat = "dd/mm/yy"
+            myShortFormat = "dd/mm"
         Else
-            myv2 = "mm/dd/yy"
-            myv3 = "mm/dd"
+            myLongFormat = "mm/dd/yy"
+            myShortFormat = "mm/dd"
         End If
 
         'ho bisogno di un valore di default
@@ -544,7 +544,7 @@ Partial Public Class ScProOCX
         my_hwidth = pic_calendarioP.Height
 
         'alla prima iterazione va stampato il giorno senza riferimentoru 
-        myv1 = VB6.Format(TMP_GanttIni, myv2)
+        mylabel = VB6.Format(TMP_GanttIni, myLongFormat)
 
         i = 0
 
@@ -552,49 +552,49 @@ Partial Public Class ScProOCX
             ' i starts at 1, so the loop labels the days after TMP_GanttIni's own day.
             i = i + 1
             If mystyle = 0 Then
-                myv1 = VB6.Format(DateAdd(DateInterval.Day, CDbl(i), TMP_GanttIni), myv2)
-                mymeasure = e.Graphics.MeasureString(myv1, myfont)
+                mylabel = VB6.Format(DateAdd(DateInterval.Day, CDbl(i), TMP_GanttIni), myLongFormat)
+                mymeasure = e.Graphics.MeasureString(mylabel, myfont)
                 Single_Dur_Stat = mymeasure.Width
                 ' Falls back from full date to short date, then day number, then nothing, until
                 ' the text fits the day width.
                 If Single_Dur_Stat > (my_hwidth_old) Then
                     'dd/mm/dd (meglio mmddyy)
-                    myv1 = VB6.Format(DateAdd(DateInterval.Day, CDbl(i), TMP_GanttIni), myv3)
-                    mymeasure = e.Graphics.MeasureString(myv1, myfont)
+                    mylabel = VB6.Format(DateAdd(DateInterval.Day, CDbl(i), TMP_GanttIni), myShortFormat)
+                    mymeasure = e.Graphics.MeasureString(mylabel, myfont)
                     Single_Dur_Stat = mymeasure.Width
                 End If
                 If Single_Dur_Stat > (my_hwidth_old) Then
-                    myv1 = VB6.Format(DateAdd(DateInterval.Day, CDbl(i), TMP_GanttIni), "dd")
-                    mymeasure = e.Graphics.MeasureString(myv1, myfont)
+                    mylabel = VB6.Format(DateAdd(DateInterval.Day, CDbl(i), TMP_GanttIni), "dd")
+                    mymeasure = e.Graphics.MeasureString(mylabel, myfont)
                     Single_Dur_Stat = mymeasure.Width
                 End If
                 If Single_Dur_Stat > (my_hwidth_old) Then
                     'unknown layout
-                    myv1 = ""
-                    mymeasure = e.Graphics.MeasureString(myv1, myfont)
+                    mylabel = ""
+                    mymeasure = e.Graphics.MeasureString(mylabel, myfont)
                     Single_Dur_Stat = mymeasure.Width
                 End If
             End If
             'simile al classico 2007
             If mystyle = 1 Then
-                myv1 = VB6.Format(DateAdd(DateInterval.Day, CDbl(i), TMP_GanttIni), "ddd (dd)")
-                mymeasure = e.Graphics.MeasureString(myv1, myfont)
+                mylabel = VB6.Format(DateAdd(DateInterval.Day, CDbl(i), TMP_GanttIni), "ddd (dd)")
+                mymeasure = e.Graphics.MeasureString(mylabel, myfont)
                 Single_Dur_Stat = mymeasure.Width
                 If Single_Dur_Stat > (my_hwidth_old) Then
                     '(ddd)
-                    myv1 = VB6.Format(DateAdd(DateInterval.Day, CDbl(i), TMP_GanttIni), "ddd")
-                    mymeasure = e.Graphics.MeasureString(myv1, myfont)
+                    mylabel = VB6.Format(DateAdd(DateInterval.Day, CDbl(i), TMP_GanttIni), "ddd")
+                    mymeasure = e.Graphics.MeasureString(mylabel, myfont)
                     Single_Dur_Stat = mymeasure.Width
                 End If
                 If Single_Dur_Stat > (my_hwidth_old) Then
-                    myv1 = VB6.Format(DateAdd(DateInterval.Day, CDbl(i), TMP_GanttIni), "dd")
-                    mymeasure = e.Graphics.MeasureString(myv1, myfont)
+                    mylabel = VB6.Format(DateAdd(DateInterval.Day, CDbl(i), TMP_GanttIni), "dd")
+                    mymeasure = e.Graphics.MeasureString(mylabel, myfont)
                     Single_Dur_Stat = mymeasure.Width
                 End If
                 If Single_Dur_Stat > (my_hwidth_old) Then
                     'unknown layout
-                    myv1 = ""
-                    mymeasure = e.Graphics.MeasureString(myv1, myfont)
+                    mylabel = ""
+                    mymeasure = e.Graphics.MeasureString(mylabel, myfont)
                     Single_Dur_Stat = mymeasure.Width
                 End If
             End If
@@ -603,7 +603,7 @@ Partial Public Class ScProOCX
             mypw = my_hpoint + (my_hwidth_old / 2) - Single_Dur_Stat / 2
             'da allineare a sinistra ?
             myph = my_hwidth * 1 / 3
-            e.Graphics.DrawString(myv1, myfont, myBrush, mypw, myph)
+            e.Graphics.DrawString(mylabel, myfont, myBrush, mypw, myph)
 
             mypx = my_hwidth * 2 / 3
             mypt = 1
@@ -619,54 +619,54 @@ Partial Public Class ScProOCX
         my_hwidth = pic_calendarioP.Height
 
         If mystyle = 0 Then
-            myv1 = VB6.Format(TMP_GanttIni, myv2)
-            mymeasure = e.Graphics.MeasureString(myv1, myfont)
+            mylabel = VB6.Format(TMP_GanttIni, myLongFormat)
+            mymeasure = e.Graphics.MeasureString(mylabel, myfont)
             Single_Dur_Stat = mymeasure.Width
             If Single_Dur_Stat > (Single_From_Stat) Then
                 'dd/mm/dd (meglio mmddyy)
-                myv1 = VB6.Format(TMP_GanttIni, myv3)
-                mymeasure = e.Graphics.MeasureString(myv1, myfont)
+                mylabel = VB6.Format(TMP_GanttIni, myShortFormat)
+                mymeasure = e.Graphics.MeasureString(mylabel, myfont)
                 Single_Dur_Stat = mymeasure.Width
             End If
             If Single_Dur_Stat > (Single_From_Stat) Then
-                myv1 = VB6.Format(TMP_GanttIni, "dd")
-                mymeasure = e.Graphics.MeasureString(myv1, myfont)
+                mylabel = VB6.Format(TMP_GanttIni, "dd")
+                mymeasure = e.Graphics.MeasureString(mylabel, myfont)
                 Single_Dur_Stat = mymeasure.Width
             End If
             If Single_Dur_Stat > (Single_From_Stat) Then
                 'unknown layout
-                myv1 = ""
-                mymeasure = e.Graphics.MeasureString(myv1, myfont)
+                mylabel = ""
+                mymeasure = e.Graphics.MeasureString(mylabel, myfont)
                 Single_Dur_Stat = mymeasure.Width
             End If
         End If
         'simile al classico 2007
         If mystyle = 1 Then
-            myv1 = VB6.Format(TMP_GanttIni, "ddd (dd)")
-            mymeasure = e.Graphics.MeasureString(myv1, myfont)
+            mylabel = VB6.Format(TMP_GanttIni, "ddd (dd)")
+            mymeasure = e.Graphics.MeasureString(mylabel, myfont)
             Single_Dur_Stat = mymeasure.Width
             If Single_Dur_Stat > (Single_From_Stat) Then
                 '(ddd)
-                myv1 = VB6.Format(TMP_GanttIni, "ddd")
-                mymeasure = e.Graphics.MeasureString(myv1, myfont)
+                mylabel = VB6.Format(TMP_GanttIni, "ddd")
+                mymeasure = e.Graphics.MeasureString(mylabel, myfont)
                 Single_Dur_Stat = mymeasure.Width
             End If
             If Single_Dur_Stat > (Single_From_Stat) Then
-                myv1 = VB6.Format(TMP_GanttIni, "dd")
-                mymeasure = e.Graphics.MeasureString(myv1, myfont)
+                mylabel = VB6.Format(TMP_GanttIni, "dd")
+                mymeasure = e.Graphics.MeasureString(mylabel, myfont)
                 Single_Dur_Stat = mymeasure.Width
             End If
             If Single_Dur_Stat > (Single_From_Stat) Then
                 'unknown layout
-                myv1 = ""
-                mymeasure = e.Graphics.MeasureString(myv1, myfont)
+                mylabel = ""
+                mymeasure = e.Graphics.MeasureString(mylabel, myfont)
                 Single_Dur_Stat = mymeasure.Width
             End If
         End If
         mypw = my_hpoint + (Single_From_Stat / 2) - Single_Dur_Stat / 2
         'da allineare a sinistra ?
         myph = my_hwidth * 1 / 3
-        e.Graphics.DrawString(myv1, myfont, myBrush, mypw, myph)
+        e.Graphics.DrawString(mylabel, myfont, myBrush, mypw, myph)
 
         mypx = 0
         ' A horizontal separator at two thirds of the header height spans the whole width.

@@ -112,8 +112,7 @@ Partial Public Class ScProOCX
     End Sub
 	
     Private Sub TBdrop(ByRef Source As PictureBox, ByRef x As Single, ByRef y As Single, ByRef target As String)
-        Dim Tempo1!
-        Dim res1, res2, idx_newres, idx_newstart, idx_tbdop, rstart, rres, i As Short
+        Dim idx_oldres, idx_newres, idx_newstart, idx_tbdop, rstart, rres, i As Short
         Dim old_top As Integer
         Dim oldbeg As Date
         Dim olddur!, oldavv!
@@ -165,7 +164,6 @@ Partial Public Class ScProOCX
             'default: drop action on gantt:
 
 
-            Tempo1 = y - gsng_Y
 
             ' Row hit test: resource i matches when Top <= y <= Top + Height. If no row matches,
             ' or target is not "GANTT", idx_newres stays 0 and MatRisorse(0) is used.
@@ -193,10 +191,9 @@ Partial Public Class ScProOCX
         MatBlocks(idx_tbdop).TBbeg = DateAdd(DateInterval.Minute, pic_blocco.Item(idx_tbdop).Left * (gsng_zoom * gsng_mp), olddatbase)
 
         'check if new and previous resource have different factors
-        res1 = ResIndex(rres)
-        res2 = idx_newres
-        teff_oldres = ResEff(res1)
-        teff_newres = ResEff(res2)
+        idx_oldres = ResIndex(rres)
+        teff_oldres = ResEff(idx_oldres)
+        teff_newres = ResEff(idx_newres)
 
 
         ' Duration is scaled by efficiency, old/new: 10 h at 80% moved to a 100% resource becomes
@@ -305,8 +302,7 @@ after_adjust:
 	'----------------*************************----------------
     '----------------*************************----------------
     Private Sub TBdropI(ByRef Source As PictureBox, ByRef x As Single, ByRef y As Single, ByRef target As String)
-        Dim Tempo1!
-        Dim res1, res2, idx_newres, idx_newstart, idx_tbdop, rstart, rres, i As Short
+        Dim idx_oldres, idx_newres, idx_newstart, idx_tbdop, rstart, rres, i As Short
         Dim old_top As Integer
         Dim oldbeg, myfine As Date
         Dim olddur!, oldavv!
@@ -362,7 +358,6 @@ after_adjust:
             'default: drop action on gantt:
 
 
-            Tempo1 = y - gsng_Y
 
             For i = 1 To UBound(MatRisorse)
                 ' Same row hit test as TBdrop: idx_newres stays 0 when nothing matches.
@@ -387,10 +382,9 @@ after_adjust:
         MatBlocks(idx_tbdop).TBbeg = DateAdd(DateInterval.Minute, pic_blocco.Item(idx_tbdop).Left * (gsng_zoom * gsng_mp), olddatbase)
 
         'check if new and previous resource have different factors
-        res1 = ResIndex(rres)
-        res2 = idx_newres
-        teff_oldres = ResEff(res1)
-        teff_newres = ResEff(res2)
+        idx_oldres = ResIndex(rres)
+        teff_oldres = ResEff(idx_oldres)
+        teff_newres = ResEff(idx_newres)
 
 
         MatBlocks(idx_tbdop).TBdur = olddur * (teff_oldres / 100) * (100 / teff_newres)
@@ -776,7 +770,7 @@ after_adjust2:
         'New_TbBeg    new tb start time, optional. Default is recomputed on block old start time
 
         Dim Old_Top_P, old_left_p As Integer
-        Dim idx_vecchia_res_user1, idx_tbreker, idx_newres_user1, rstart As Short
+        Dim id_oldres, idx_tbreker, idx_newres, rstart As Short
 
         Dim Old_InizioTB_data As Date
 
@@ -794,29 +788,29 @@ after_adjust2:
         ' Twips are stored in Integer, as a block can lie beyond 32767 twips.
         Old_Top_P = VB6.PixelsToTwipsY(pic_blocco(Index).Top) 'top vecchio
         old_left_p = VB6.PixelsToTwipsX(pic_blocco(Index).Left) 'left vecchio
-        idx_vecchia_res_user1 = MatBlocks(Index).IDres
+        id_oldres = MatBlocks(Index).IDres
         Old_InizioTB_data = MatBlocks(Index).TBbeg
         ' The sentinel default keeps the block's current start.
         If New_TbBeg = #1/1/2000# Then New_TbBeg = MatBlocks(Index).TBbeg
 
-        idx_newres_user1 = ResIndex(New_TbRes)
-        pic_blocco(Index).Top = lbl_risorse.Item(idx_newres_user1).Top
+        idx_newres = ResIndex(New_TbRes)
+        pic_blocco(Index).Top = lbl_risorse.Item(idx_newres).Top
         ' Minutes over zoom*mp give pixels: 600 min with zoom*mp 2 is 300 pixels.
         pic_blocco(Index).Left = DateDiff(DateInterval.Minute, olddatbase, New_TbBeg) / (gsng_zoom * gsng_mp)
 
 
         pic_blocco.Item(Index).BringToFront()
 
-        MatBlocks(Index).IDres = MatRisorse(idx_newres_user1).ID
+        MatBlocks(Index).IDres = MatRisorse(idx_newres).ID
         ' The start is recomputed from the pixel-rounded Left, so it snaps to whole pixels.
         MatBlocks(Index).TBbeg = DateAdd(DateInterval.Minute, pic_blocco(Index).Left * (gsng_zoom * gsng_mp), olddatbase)
 
         'adjust duration
         'check if new and previous resource have different factors
-        idx_tbreker = ResIndex(idx_vecchia_res_user1)
+        idx_tbreker = ResIndex(id_oldres)
 
         teff_oldres = ResEff(idx_tbreker)
-        teff_newres = ResEff(idx_newres_user1)
+        teff_newres = ResEff(idx_newres)
 
         newdur = MatBlocks(Index).TBdur
         newavv = MatBlocks(Index).TBavv
@@ -829,7 +823,7 @@ after_adjust2:
         If gint_GanttDropMode = 1 Then
 
             ' A cross-group move skips allocation with retvalue 0, so the block is restored.
-            If MatRisorse(ResIndex(idx_vecchia_res_user1)).Group <> MatRisorse(ResIndex(New_TbRes)).Group Then
+            If MatRisorse(ResIndex(id_oldres)).Group <> MatRisorse(ResIndex(New_TbRes)).Group Then
 
                 retvalue = 0
                 GoTo TbMuoviF
@@ -903,7 +897,7 @@ TbMuoviF:
             pic_blocco.Item(Index).Top = VB6.TwipsToPixelsY(Old_Top_P)
             pic_blocco.Item(Index).Left = VB6.TwipsToPixelsX(old_left_p)
 
-            MatBlocks(Index).IDres = idx_vecchia_res_user1
+            MatBlocks(Index).IDres = id_oldres
             MatBlocks(Index).TBbeg = Old_InizioTB_data
             '    'Worked out using the initial  duration figures instead of current figures
             MatBlocks(Index).TBdur = newdur

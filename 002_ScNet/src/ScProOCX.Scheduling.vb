@@ -389,8 +389,8 @@ errHandler:
         On Error GoTo errHandler
         Dim i As Short, z As Short
         Dim refhours As Integer, reftime As Integer
-        Dim myweight1 As Integer, myweight2 As Integer
-        Dim myweight4 As Short, myweight5 As Short
+        Dim myBookWeight As Integer, myEndWeight As Integer
+        Dim myUrgencyWeight As Short, myLevelWeight As Short
         Dim myweight As Integer
         Dim myparamdate As Date
         Dim myStep As Short
@@ -417,8 +417,8 @@ errHandler:
             If reftime < 0 Then reftime = 0
             ' Older bookings weigh more. For example, 50 h before the window end over a 100 h span
             ' with SchBook 100 gives 50, capped at 100.
-            myweight1 = Int(reftime * SchBook / refhours)
-            If myweight1 > 100 Then myweight1 = 100
+            myBookWeight = Int(reftime * SchBook / refhours)
+            If myBookWeight > 100 Then myBookWeight = 100
             ' Calcolo variabile end
             reftime = GanttWin * 24
             If reftime <= 0 Then reftime = 1
@@ -426,13 +426,13 @@ errHandler:
             If mydiffminu < 0 Then mydiffminu = 0
             ' Earlier due dates weigh more. For example, due 60 h before the end of a 240 h window
             ' with SchEnd 100 gives 25, capped at 100.
-            myweight2 = Int(mydiffminu * SchEnd / reftime)
-            If myweight2 > 100 Then myweight2 = 100
+            myEndWeight = Int(mydiffminu * SchEnd / reftime)
+            If myEndWeight > 100 Then myEndWeight = 100
             ' Urgency and level products are not capped. A result above the Short range raises an
             ' error, and the handler reports 0.
-            myweight4 = MatBlocks(i).TBurgency * SchUrgency
-            myweight5 = MatBlocks(i).TBlevel * SchLevel
-            myweight = myweight1 + myweight2 + myweight4 + myweight5
+            myUrgencyWeight = MatBlocks(i).TBurgency * SchUrgency
+            myLevelWeight = MatBlocks(i).TBlevel * SchLevel
+            myweight = myBookWeight + myEndWeight + myUrgencyWeight + myLevelWeight
             MatPesi(1, i) = i
             MatPesi(2, i) = myweight
             MatPesi(3, i) = MatBlocks(i).Desc

@@ -12,7 +12,7 @@ Partial Public Class ScProOCX
     Inherits System.Windows.Forms.ContainerControl
 
 
-#Region " example base function to implement"
+#Region "Drag and drop"
     Private Sub pic_main_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles pic_main.DragDrop
     End Sub
     Private Sub pic_gantt_DragDrop(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles pic_gantt.DragDrop

@@ -33,17 +33,13 @@ Partial Public Class ScProOCX
 
         'IMPLEMENTAZIONE TOOLTIP GANTT
 
-        Dim KeyKey As Long
-
-        ' keyData carries modifier flags in its high bits, so Ctrl+Z is 131162 rather than 90.
-        ' Only a plain Z with no modifiers will match the test below.
-        KeyKey = keyData
+        ' keyData carries modifier flags in its high bits, so Ctrl+Z is not Keys.Z. Only a plain
+        ' Z with no modifiers will match the test below.
 
         ' The shortcut works only when the Gantt tooltip setting is exactly 1. Any other value
         ' ignores the key.
         If gint_GanttToolTip = 1 Then
-            ' 90 is the value of Keys.Z.
-            If KeyKey = 90 Then
+            If keyData = Keys.Z Then
                 ' Zero means no task is current, so there is nothing to describe.
                 If gint_curindex <> 0 Then
                     ' Rebuilds the tooltip for the current task on every press. Holding the key

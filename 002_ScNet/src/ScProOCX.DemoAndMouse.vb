@@ -222,7 +222,7 @@ Partial Public Class ScProOCX
         Dim X As Single = VB6.PixelsToTwipsX(eventArgs.X)
         Dim Y As Single = VB6.PixelsToTwipsY(eventArgs.Y)
 
-        If Button = 1 Then
+        If Button = VB6.MouseButtonConstants.LeftButton Then
             gint_V = 1
 
             gsng_V = Y
@@ -379,7 +379,7 @@ Partial Public Class ScProOCX
 
 
         ' A drag starts only when the chart is not locked and the left button is down.
-        If gint_GanttLock = 0 And gint_button = 1 Then
+        If gint_GanttLock = 0 And gint_button = VB6.MouseButtonConstants.LeftButton Then
             Dim dragArgs As New TbBeforeDragEventArgs(index, drOk)
             RaiseEvent TbBeforeDrag(Me, dragArgs)
             drOk = dragArgs.Abort

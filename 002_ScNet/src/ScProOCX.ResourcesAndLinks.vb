@@ -96,7 +96,7 @@ Partial Public Class ScProOCX
         If gdat_GanttRef <> #1/1/2000# Then ldat_Start = gdat_GanttRef Else ldat_Start = gdat_GanttIni
         MaxNw = UBound(MatNonWork)
         ' NwDur is in hours and is added as minutes. For example, 1.5 becomes 90 minutes.
-        ldat_End = DateAdd("n", NwDur * 60, NwBeg)
+        ldat_End = DateAdd(DateInterval.Minute, NwDur * 60, NwBeg)
         NwIndex = ResIndex(NwRes)
         ' ResIndex returns 0 when no resource matches, so 0 stops the add here.
         If NwIndex = 0 Then
@@ -131,7 +131,7 @@ Partial Public Class ScProOCX
 
         ' Minutes from the chart start divided by gsng_zoom * gsng_mp. For example, 120 minutes at
         ' a product of 2 gives a Left of 60.
-        lsng_TmLeft = DateDiff("n", ldat_Start, NwBeg) / (gsng_zoom * gsng_mp)
+        lsng_TmLeft = DateDiff(DateInterval.Minute, ldat_Start, NwBeg) / (gsng_zoom * gsng_mp)
         lsng_TmWidth = Int(NwDur * 60) / (gsng_zoom * gsng_mp)
         lsng_TmTop = 0
         ' In mode 1 no box is loaded. The entry is stored and only the Gantt panel is invalidated.
@@ -253,27 +253,27 @@ Partial Public Class ScProOCX
 
             If NwRes(myNw) = Index Then
                 ldat_Inizio = NwBeg(myNw)
-                ldat_Fine = DateAdd("n", NwDur(myNw) * 60, NwBeg(myNw))
+                ldat_Fine = DateAdd(DateInterval.Minute, NwDur(myNw) * 60, NwBeg(myNw))
                 'INIZIA CON INIZIO A NW
                 If ldat_Inizio >= Istart And ldat_Fine <= Iend Then
-                    lsng_Capacita = lsng_Capacita + DateDiff("n", ldat_Inizio, ldat_Fine) / 60
+                    lsng_Capacita = lsng_Capacita + DateDiff(DateInterval.Minute, ldat_Inizio, ldat_Fine) / 60
                 End If
                 If ldat_Inizio >= Istart And ldat_Inizio < Iend And ldat_Fine > Iend Then
-                    lsng_Capacita = lsng_Capacita + DateDiff("n", ldat_Inizio, Iend) / 60
+                    lsng_Capacita = lsng_Capacita + DateDiff(DateInterval.Minute, ldat_Inizio, Iend) / 60
                 End If
                 ' The four overlap tests cannot both hold for one period, so each non-work period
                 ' adds at most once. A period that only touches the window at an edge adds
                 ' nothing.
                 If ldat_Inizio < Istart And ldat_Fine <= Iend And ldat_Fine > Istart Then
-                    lsng_Capacita = lsng_Capacita + DateDiff("n", Istart, ldat_Fine) / 60
+                    lsng_Capacita = lsng_Capacita + DateDiff(DateInterval.Minute, Istart, ldat_Fine) / 60
                 End If
                 If ldat_Inizio < Istart And ldat_Fine > Iend Then
-                    lsng_Capacita = lsng_Capacita + DateDiff("n", Istart, Iend) / 60
+                    lsng_Capacita = lsng_Capacita + DateDiff(DateInterval.Minute, Istart, Iend) / 60
                 End If
             End If
         Next myNw
 
-        lsng_tempo = DateDiff("n", Istart, Iend) / 60
+        lsng_tempo = DateDiff(DateInterval.Minute, Istart, Iend) / 60
 
         ' The result is the window's hours minus the non-work hours inside it. For example, a
         ' window from 8:00 to 17:00 with a 12:00 to 13:00 break gives 9 - 1 = 8.

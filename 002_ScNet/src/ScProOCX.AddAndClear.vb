@@ -470,7 +470,7 @@ error_exit:
         Dim int_work(6, 0) As Object
         Dim int_ris, int_num, int_primo, int_last, int_idres, int_blocco As Short
         Dim OraBeg As Date
-        Dim int_allora, fine_gantt As Date
+        Dim ldat_allocated, fine_gantt As Date
 
 
         ' Columns 1 to 6 hold index, original start, top and left in twips, TBavv and TBnw; column
@@ -519,16 +519,16 @@ error_exit:
                 If int_ris = 0 Then
                     GoTo fakeexit
                 End If
-                int_allora = MatBlocks(int_ris).TBbeg
-                If int_num <> 1 And int_allora <> OraBeg Then
-                    OraBeg = int_allora
+                ldat_allocated = MatBlocks(int_ris).TBbeg
+                If int_num <> 1 And ldat_allocated <> OraBeg Then
+                    OraBeg = ldat_allocated
                     int_ris = 0
                     If OraBeg > fine_gantt Then
                         GoTo fakeexit
                     End If
                     Exit For
                 Else
-                    OraBeg = int_allora
+                    OraBeg = ldat_allocated
                     If OraBeg > fine_gantt Then
                         int_ris = 0
                         GoTo fakeexit

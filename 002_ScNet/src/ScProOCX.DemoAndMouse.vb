@@ -362,10 +362,10 @@ Partial Public Class ScProOCX
         Dim Shift As Short = System.Windows.Forms.Control.ModifierKeys \ &H10000
         Dim x As Single
         Dim y As Single
-        Dim drOk As Boolean
+        Dim abortDrag As Boolean
 
         index = pic_blocco.GetIndex(eventSender)
-        drOk = False
+        abortDrag = False
 
         ' Click events carry no button, so MouseDown and MouseUp store it in gint_button for the
         ' Click handlers to report.
@@ -380,10 +380,10 @@ Partial Public Class ScProOCX
 
         ' A drag starts only when the chart is not locked and the left button is down.
         If gint_GanttLock = 0 And gint_button = VB6.MouseButtonConstants.LeftButton Then
-            Dim dragArgs As New TbBeforeDragEventArgs(index, drOk)
+            Dim dragArgs As New TbBeforeDragEventArgs(index, abortDrag)
             RaiseEvent TbBeforeDrag(Me, dragArgs)
-            drOk = dragArgs.Abort
-            If drOk Then Exit Sub
+            abortDrag = dragArgs.Abort
+            If abortDrag Then Exit Sub
             ' DoDragDrop does not return until the drag ends.
             pic_blocco(index).DoDragDrop(pic_blocco(index), DragDropEffects.Copy)
 

@@ -118,7 +118,7 @@ Partial Public Class ScProOCX
         Dim olddur!, oldavv!
         Dim old_left As Integer
         Dim newmode As Short
-        Dim pausableflag As Boolean
+        Dim abortDrop As Boolean
 
         Dim teff_oldres, teff_newres As Short
 
@@ -140,13 +140,13 @@ Partial Public Class ScProOCX
         ' Any TbLocked date other than the sentinel freezes the block.
         If MatBlocks(idx_tbdop).TbLocked <> #1/1/2000# Then Exit Sub
 
-        pausableflag = False
+        abortDrop = False
 
-        Dim dropArgs As New TbBeforeDropEventArgs(idx_tbdop, pausableflag)
+        Dim dropArgs As New TbBeforeDropEventArgs(idx_tbdop, abortDrop)
         RaiseEvent TbBeforeDrop(Me, dropArgs)
-        pausableflag = dropArgs.Abort
+        abortDrop = dropArgs.Abort
 
-        If pausableflag Then Exit Sub
+        If abortDrop Then Exit Sub
 
         ' The old position and data are saved so the restore branch can undo the drop.
         old_top = Source.Top
@@ -317,7 +317,7 @@ after_adjust:
         Dim teff_oldres, teff_newres As Short
 
         Dim olddatbase As Date
-        Dim pausableflag As Boolean
+        Dim abortDrop As Boolean
 
         If gdat_GanttRef <> #1/1/2000# Then
             olddatbase = gdat_GanttRef
@@ -332,13 +332,13 @@ after_adjust:
 
         If MatBlocks(idx_tbdop).TbLocked <> #1/1/2000# Then Exit Sub
 
-        pausableflag = False
+        abortDrop = False
 
-        Dim dropArgs As New TbBeforeDropEventArgs(idx_tbdop, pausableflag)
+        Dim dropArgs As New TbBeforeDropEventArgs(idx_tbdop, abortDrop)
         RaiseEvent TbBeforeDrop(Me, dropArgs)
-        pausableflag = dropArgs.Abort
+        abortDrop = dropArgs.Abort
 
-        If pausableflag Then Exit Sub
+        If abortDrop Then Exit Sub
 
         old_top = Source.Top
         old_left = Source.Left

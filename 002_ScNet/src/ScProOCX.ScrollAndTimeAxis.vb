@@ -37,43 +37,43 @@ Partial Public Class ScProOCX
 	''' #1/1/2000# marks "no date given"; only the zoom branches (2 and -2) read Newdate.
 	''' </summary>
 	Private Sub asseX(ByRef sposta As Short, Optional ByRef Newdate As Date = #1/1/2000#)
-		Dim str_sp As Short
+		Dim mustPage As Short
 		Dim newframe As Double
 		Dim olddate, oldFrameStart As Date
 		'7 se siamo in scrolling prg
 		If gint_GanttScrollMode = 0 Then Exit Sub
-		str_sp = 0
+		mustPage = 0
 		Dim windowEnd As Date
 		' windowEnd is the end of the whole window, glng_GanttWin days after gdat_GanttIni.
 		windowEnd = DateAdd(DateInterval.Day, glng_GanttWin, gdat_GanttIni)
 		If glng_GanttWin = 0 Then Exit Sub
-		Dim strout As Double
-		strout = VB6.PixelsToTwipsX(pic_main.Width) - VB6.PixelsToTwipsX(pic_risorse.Width)
-		Dim xy As Double
-		xy = VB6.PixelsToTwipsX(pic_gantt.Left) + VB6.PixelsToTwipsX(pic_gantt.Width) - VB6.PixelsToTwipsX(pic_risorse.Width)
+		Dim visibleWidth As Double
+		visibleWidth = VB6.PixelsToTwipsX(pic_main.Width) - VB6.PixelsToTwipsX(pic_risorse.Width)
+		Dim chartRight As Double
+		chartRight = VB6.PixelsToTwipsX(pic_gantt.Left) + VB6.PixelsToTwipsX(pic_gantt.Width) - VB6.PixelsToTwipsX(pic_risorse.Width)
 		' Paging right starts only when the chart's right edge is within one twip of the visible
 		' area and the frame ends before the window end.
-		If strout > xy - 1 And sposta = 1 Then
+		If visibleWidth > chartRight - 1 And sposta = 1 Then
 			If GanttFrameEnd < windowEnd Then
-				str_sp = 1
+				mustPage = 1
 			End If
 		End If
 		' Paging left starts only when the chart sits at the resource column and the frame begins
 		' after GanttIni.
 		If VB6.PixelsToTwipsX(pic_gantt.Left) >= VB6.PixelsToTwipsX(pic_risorse.Width) - 1 And sposta = -1 Then
 			If DateDiff(DateInterval.Minute, GanttIni, GanttFrameStart) > 0 Then
-				str_sp = 1
+				mustPage = 1
 			End If
 		End If
 		If Newdate <> #1/1/2000# Then
 			If sposta = 2 Then 'zoom
-				If Newdate < windowEnd Then str_sp = 1
+				If Newdate < windowEnd Then mustPage = 1
 			End If
 			If sposta = -2 Then
-				If DateDiff(DateInterval.Minute, GanttIni, Newdate) >= 0 Then str_sp = 1
+				If DateDiff(DateInterval.Minute, GanttIni, Newdate) >= 0 Then mustPage = 1
 			End If
 		End If
-		If str_sp = 0 Then Exit Sub
+		If mustPage = 0 Then Exit Sub
 		System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
 		lbl_framing.Top = VB6.TwipsToPixelsY(VB6.PixelsToTwipsY(pic_main.Top) + VB6.PixelsToTwipsY(pic_main.Height) / 2 - VB6.PixelsToTwipsY(lbl_framing.Height) / 2)
 		lbl_framing.Left = VB6.TwipsToPixelsX(VB6.PixelsToTwipsX(pic_main.Left) + VB6.PixelsToTwipsX(pic_main.Width) / 2 - VB6.PixelsToTwipsX(lbl_framing.Width) / 2)
